@@ -507,16 +507,16 @@ namespace ImagesCmp
                 // loading fails, the current resources stay in place.
                 if (global.pLangusge == 0)
                 {
-                    dict = Application.LoadComponent(new System.Uri("/BugWin;component/Resources/StringTable_cn.xaml", System.UriKind.Relative)) as ResourceDictionary;
+                    dict = Application.LoadComponent(new System.Uri("/ImagesCmp;component/Resources/StringTable_cn.xaml", System.UriKind.Relative)) as ResourceDictionary;
 
                 }
                 if (global.pLangusge == 1)
                 {
-                    dict = Application.LoadComponent(new System.Uri("/BugWin;component/Resources/StringTable_en.xaml", System.UriKind.Relative)) as ResourceDictionary;
+                    dict = Application.LoadComponent(new System.Uri("/ImagesCmp;component/Resources/StringTable_en.xaml", System.UriKind.Relative)) as ResourceDictionary;
                 }
                 if (global.pLangusge == 2)
                 {
-                    dict = Application.LoadComponent(new System.Uri("/BugWin;component/Resources/StringTable_tc.xaml", System.UriKind.Relative)) as ResourceDictionary;
+                    dict = Application.LoadComponent(new System.Uri("/ImagesCmp;component/Resources/StringTable_tc.xaml", System.UriKind.Relative)) as ResourceDictionary;
                 }
 
             }
@@ -587,6 +587,7 @@ namespace ImagesCmp
             // The native call takes bytes, so the path is encoded in the system ANSI code page.
             byte[] vPathBuf = Encoding.Default.GetBytes(vPath);
             SetFormatType(0);
+            System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(vPath));
             CaptureFromPreview(vPathBuf);
             // Owner must be a MainWindow, or this cast throws.
             MainWindow ParentWin = (MainWindow)Owner;

@@ -30,6 +30,16 @@ namespace ImagesCmp
         };
 
         /// <summary>
+        /// The three freehand pens, as numbered in PenType: A, B and C objects
+        /// </summary>
+        public enum penType
+        {
+              RingPen = 0
+            , PainBucketPen = 1
+            , FreePen = 2
+        };
+
+        /// <summary>
         /// Paint Object
         /// </summary>
         public struct PaintObj

@@ -241,12 +241,31 @@ namespace ImagesCmp
 
             if (isFind == false)
             {
-                CmpItem cmpD = (CmpItem)tempcnv.FindName("cmpD");
+                CmpItem cmpD = (CmpItem)tempcnv.FindName("ctlCmpScreen0");
                 if (cmpD != null)
                 {
+                    // The first pane becomes the selection, so the pane that shows the border is
+                    // the one that shots, undo and clear act on.
+                    global.ScreenId = 0;
                     cmpD.CamPanel.BorderThickness = new Thickness(1, 1, 1, 1);
                 }
             }
+        }
+        #endregion
+
+        #region 查找字符串资源
+        [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
+        public static string FindStringResource(string key)
+        {
+            // A string table is merged into the window that loads it (CamWindow loads its own),
+            // so every open window is searched.
+            foreach (Window win in Application.Current.Windows)
+            {
+                string str = win.TryFindResource(key) as string;
+                if (str != null)
+                    return str;
+            }
+            return null;
         }
         #endregion
 
@@ -875,7 +894,7 @@ namespace ImagesCmp
                     CmpItem ctlCmp = (CmpItem)cnv.FindName(CtlName);
                     if (ctlCmp != null)
                     {
-                        ctlCmp.inkContent.EditingMode = System.Windows.Controls.InkCanvasEditingMode.None;
+                        ctlCmp.inkContent.EditingMode = mode;
                     }
                 }
             }
@@ -896,8 +915,9 @@ namespace ImagesCmp
         public void DialogClose(string dlgDame)
         {
             // Each key closes a fixed set of popup dialogs. A dialog left out of a set, such as
-            // mGeomDlg for "partColor", stays open when that key is used.
-            if (dlgDame == "partColor")
+            // mGeomDlg for "partColor", stays open when that key is used. The toolbox passes the
+            // second name of each set: the one that keeps open the dialog it has just shown.
+            if (dlgDame == "partColor" || dlgDame == "LineWidth")
             {
                 if (mLineTypeDlg != null)
                 {
@@ -935,7 +955,7 @@ namespace ImagesCmp
                     }
                 }
             }
-            if (dlgDame == "partGeom")
+            if (dlgDame == "partGeom" || dlgDame == "Trans")
             {
                 if (mGeomDlg != null)
                 {
@@ -974,7 +994,7 @@ namespace ImagesCmp
                 }
             }
 
-            if (dlgDame == "penFlash")
+            if (dlgDame == "penFlash" || dlgDame == "Geom")
             {
                 if (mGeomDlg != null)
                 {
@@ -1012,7 +1032,7 @@ namespace ImagesCmp
                     }
                 }
             }
-            if (dlgDame == "radDlg")
+            if (dlgDame == "radDlg" || dlgDame == "FillGeom")
             {
 
                 if (mGeomDlg != null)
@@ -1051,7 +1071,7 @@ namespace ImagesCmp
                     }
                 }
             }
-            if (dlgDame == "radColor")
+            if (dlgDame == "radColor" || dlgDame == "Color")
             {
                 if (mGeomDlg != null)
                 {
@@ -1089,7 +1109,7 @@ namespace ImagesCmp
                     }
                 }
             }
-            if (dlgDame == "radFillGeom")
+            if (dlgDame == "radFillGeom" || dlgDame == "LineTypeDlg")
             {
                 if (mGeomDlg != null)
                 {
@@ -1134,7 +1154,7 @@ namespace ImagesCmp
                     }
                 }
             }
-            if (dlgDame == "radLineType")
+            if (dlgDame == "radLineType" || dlgDame == "LineType")
             {
                 if (mLineTypeDlg != null)
                 {
@@ -1180,8 +1200,8 @@ namespace ImagesCmp
         public void SetInkContentCursor()
         {
             // The tool types are tested one after another, and at most one branch matches. For
-            // ptNone the arrow cursor is restored.
-            if (global.pPaintType == global.PaintType.ptNone)
+            // ptMove the arrow cursor is restored.
+            if (global.pPaintType == global.PaintType.ptMove)
             {
                 this.ToSetInkContentCursor(System.Windows.Input.Cursors.Arrow);
             }
@@ -1266,7 +1286,7 @@ namespace ImagesCmp
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
         public void UpdatePaintToolsUI()
         {
-            if (global.pPaintType == global.PaintType.ptNone)
+            if (global.pPaintType == global.PaintType.ptMove)
             {
                 // Only this branch checks that the toolbar exists. The branches below use it
                 // directly.

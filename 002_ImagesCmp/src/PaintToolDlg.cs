@@ -108,15 +108,15 @@ namespace ImagesCmp
                     pDrawingAttributes.Height = global.PaintArbitraryLObjC.mLineWidth;
                 }
 
-                Canvas pCanvas = (Canvas)pMainWindow.ControlPanel.FindName("CCanvasInk");
+                Canvas pCanvas = (Canvas)pMainWindow.ControlPanel.FindName("cnvMuliScreen");
                 if (pCanvas != null)
                 {
-                    // The panes are looked up by name, from CmpItem0 to CmpItem31. Names that are
+                    // The panes are looked up by name, from ctlCmpScreen0 to ctlCmpScreen31. Names that are
                     // not found are skipped, so fewer than 32 panes is fine. A pane numbered 32 or
                     // higher would never receive the new attributes.
                     for (int i = 0; i < 32; i++)
                     {
-                        string name = "CmpItem" + Convert.ToString(i);
+                        string name = "ctlCmpScreen" + Convert.ToString(i);
                         CmpItem pCmpItem = (CmpItem)pCanvas.FindName(name);
                         if (pCmpItem != null)
                         {
@@ -133,12 +133,12 @@ namespace ImagesCmp
                 pDrawingAttributes.Width = global.PaintFlashLObj.mLineWidth;
                 pDrawingAttributes.Height = global.PaintFlashLObj.mLineWidth;
 
-                Canvas pCanvas = (Canvas)pMainWindow.ControlPanel.FindName("CCanvasInk");
+                Canvas pCanvas = (Canvas)pMainWindow.ControlPanel.FindName("cnvMuliScreen");
                 if (pCanvas != null)
                 {
                     for (int i = 0; i < 32; i++)
                     {
-                        string name = "CmpItem" + Convert.ToString(i);
+                        string name = "ctlCmpScreen" + Convert.ToString(i);
                         CmpItem pCmpItem = (CmpItem)pCanvas.FindName(name);
                         if (pCmpItem != null)
                         {
@@ -180,12 +180,12 @@ namespace ImagesCmp
                     pDrawingAttributes.Height = global.PaintArbitraryLObjC.mLineWidth;
                 }
 
-                Canvas pCanvas = (Canvas)pMainWindow.ControlPanel.FindName("CCanvasInk");
+                Canvas pCanvas = (Canvas)pMainWindow.ControlPanel.FindName("cnvMuliScreen");
                 if (pCanvas != null)
                 {
                     for (int i = 0; i < 32; i++)
                     {
-                        string name = "CmpItem" + Convert.ToString(i);
+                        string name = "ctlCmpScreen" + Convert.ToString(i);
                         CmpItem pCmpItem = (CmpItem)pCanvas.FindName(name);
                         if (pCmpItem != null)
                         {
@@ -200,12 +200,12 @@ namespace ImagesCmp
                 pDrawingAttributes.Width = global.PaintFlashLObj.mLineWidth;
                 pDrawingAttributes.Height = global.PaintFlashLObj.mLineWidth;
 
-                Canvas pCanvas = (Canvas)pMainWindow.ControlPanel.FindName("CCanvasInk");
+                Canvas pCanvas = (Canvas)pMainWindow.ControlPanel.FindName("cnvMuliScreen");
                 if (pCanvas != null)
                 {
                     for (int i = 0; i < 32; i++)
                     {
-                        string name = "CmpItem" + Convert.ToString(i);
+                        string name = "ctlCmpScreen" + Convert.ToString(i);
                         CmpItem pCmpItem = (CmpItem)pCanvas.FindName(name);
                         if (pCmpItem != null)
                         {
@@ -249,12 +249,12 @@ namespace ImagesCmp
                     pDrawingAttributes.Height = global.PaintArbitraryLObjC.mLineWidth;
                 }
 
-                Canvas pCanvas = (Canvas)pMainWindow.ControlPanel.FindName("CCanvasInk");
+                Canvas pCanvas = (Canvas)pMainWindow.ControlPanel.FindName("cnvMuliScreen");
                 if (pCanvas != null)
                 {
                     for (int i = 0; i < 32; i++)
                     {
-                        string name = "CmpItem" + Convert.ToString(i);
+                        string name = "ctlCmpScreen" + Convert.ToString(i);
                         CmpItem pCmpItem = (CmpItem)pCanvas.FindName(name);
                         if (pCmpItem != null)
                         {
@@ -312,12 +312,12 @@ namespace ImagesCmp
                     pDrawingAttributes.Height = global.PaintArbitraryLObjC.mLineWidth;
                 }
 
-                Canvas pCanvas = (Canvas)pMainWindow.ControlPanel.FindName("CCanvasInk");
+                Canvas pCanvas = (Canvas)pMainWindow.ControlPanel.FindName("cnvMuliScreen");
                 if (pCanvas != null)
                 {
                     for (int i = 0; i < 32; i++)
                     {
-                        string name = "CmpItem" + Convert.ToString(i);
+                        string name = "ctlCmpScreen" + Convert.ToString(i);
                         CmpItem pCmpItem = (CmpItem)pCanvas.FindName(name);
                         if (pCmpItem != null)
                         {
