@@ -228,5 +228,34 @@ namespace sylatec
             return true;
         }
         #endregion
+
+        /// <summary>
+        /// The lens's current value of property 1 (the zoom the buttons step), or 0 when no
+        /// camera is open or the read fails.
+        /// </summary>
+        public static int GX_GetCurrentVal()
+        {
+            try
+            {
+                if (global.isOpenCameraA == false)
+                {
+                    return 0;
+                }
+                int VideoProcAmpProperty = 1;
+                int LOut = 0, HOut = 0, DOut = 0, COut = 0;
+
+                int hre = CameraHelp.GetVideoProcParms(VideoProcAmpProperty, ref LOut, ref HOut, ref DOut, ref COut);
+
+                if (hre == 0)
+                {
+                    return COut;
+                }
+            }
+            catch (Exception)
+            {
+            }
+
+            return 0;
+        }
     }
 }

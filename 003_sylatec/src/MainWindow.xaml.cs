@@ -1131,6 +1131,7 @@ namespace sylatec
         public PPTListDlg mPPTListDlg = new PPTListDlg();
 
         public ProgressDlg mProgressDlg = new ProgressDlg();
+        public SecondDlg.GuangxueSet mGuangxueSet = new SecondDlg.GuangxueSet();
         
 
         public GeomDlg mGeomDlg;
@@ -1451,6 +1452,10 @@ namespace sylatec
             if (mPPTListDlg != null)
             {
                 mPPTListDlg.Close();
+            }
+            if (mGuangxueSet != null)
+            {
+                mGuangxueSet.Close();
             }
             //mBottomToolDlg
             if (mBottomToolDlg != null)

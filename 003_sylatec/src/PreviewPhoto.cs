@@ -1,7 +1,6 @@
 using System.Windows;
 using System.Windows.Media;
 using System.Drawing.Imaging;
-using RisCaptureLib2;
 using Shapes = System.Windows.Shapes;
 
 

@@ -166,6 +166,9 @@ namespace sylatec
                 Left = w - Width - 2;
                 Top = h - Height - 2;
 				zpMainWin.Show();
+                // The camera DLL posts OCR progress (WM_COPYDATA) to the main window, whose handle it
+                // was given in OpenDevice, so WndProc listens there beside BottomToolDlg.WndProc.
+                System.Windows.Interop.HwndSource.FromHwnd(new System.Windows.Interop.WindowInteropHelper(zpMainWin).Handle).AddHook(WndProc);
             }
             catch (Exception err)
             {
@@ -505,7 +508,8 @@ namespace sylatec
         {
             try
             {
-                // The flag is set before BtFreeze_Click so the image is frozen for comparison.
+                // The flag is set before BtFreeze_Click so it takes its unfreeze branch: the camera
+                // is handed to the compare tool live, and the icon and flag match the reopened camera.
                 zpMainWin.mBottomToolDlg.isFreezeVideo = true;
                 zpMainWin.mBottomToolDlg.BtFreeze_Click(null, null);
                 // Every open tool dialog is closed before the main window is hidden for the

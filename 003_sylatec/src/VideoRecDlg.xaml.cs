@@ -369,6 +369,13 @@ namespace sylatec
                     // Dragging the mask is disabled while recording, because the capture rectangle
                     // was fixed when the recording started.
                     MyMark.IsEnabled = false;
+
+                    // The timer window lives as long as the recording; its stop button and
+                    // BottomToolDlg.BtVideo_Click close it.
+                    mVideoTime = new VideoTime();
+                    mVideoTime.Owner = this;
+                    mVideoTime.videoSavePath = videoSavePath;
+                    mVideoTime.Show();
                 });
                 timer.Start();
             }

@@ -1,0 +1,137 @@
+// WPF cannot run here, so these tests follow the start (App -> ShowStand -> MainWindow ->
+// BottomToolDlg) through what the build produced: sylatec.exe's IL (Mono.Cecil), its compiled
+// pages and resources (sylatec.g.resources), and the source it was built from. Each fails when a
+// window, picture or string the start loads is missing, or a toolbar button loses its handler.
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using System.Resources;
+using System.Text.RegularExpressions;
+using Mono.Cecil;
+using Mono.Cecil.Cil;
+using Xunit;
+
+public class StartTests
+{
+    static readonly string Src = FindSrc();
+    static readonly string Out = Path.Combine(Src, "bin", "Debug", "net48");
+    static readonly ModuleDefinition Exe = ModuleDefinition.ReadModule(Path.Combine(Out, "sylatec.exe"));
+    static readonly Dictionary<string, byte[]> Res = ReadResources();
+
+    static string FindSrc()
+    {
+        var dir = new DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory);
+        while (!File.Exists(Path.Combine(dir.FullName, "src", "sylatec.csproj")))
+            dir = dir.Parent;
+        return Path.Combine(dir.FullName, "src");
+    }
+
+    static Dictionary<string, byte[]> ReadResources()
+    {
+        var res = Exe.Resources.OfType<EmbeddedResource>().Single(r => r.Name == "sylatec.g.resources");
+        var all = new Dictionary<string, byte[]>();
+        using (var reader = new ResourceReader(res.GetResourceStream()))
+            foreach (DictionaryEntry e in reader)
+            {
+                var ms = new MemoryStream();
+                ((Stream)e.Value).CopyTo(ms);
+                all[(string)e.Key] = ms.ToArray();
+            }
+        return all;
+    }
+
+    static string Read(string file) => File.ReadAllText(Path.Combine(Src, file));
+
+    static IEnumerable<string> SourceFiles(string pattern) =>
+        Directory.GetFiles(Src, pattern, SearchOption.AllDirectories)
+            .Where(f => !f.Contains(Path.DirectorySeparatorChar + "obj" + Path.DirectorySeparatorChar)
+                     && !f.Contains(Path.DirectorySeparatorChar + "bin" + Path.DirectorySeparatorChar));
+
+    // The page InitializeComponent of a window class loads, e.g. "/sylatec;component/bottomtooldlg.xaml".
+    static string PageOf(string className)
+    {
+        var type = Exe.GetType(className);
+        Assert.True(type != null, className + " is not built");
+        var init = type.Methods.Single(m => m.Name == "InitializeComponent");
+        return init.Body.Instructions.Where(i => i.OpCode == OpCodes.Ldstr).Select(i => (string)i.Operand)
+            .Single(s => s.StartsWith("/sylatec;component/"));
+    }
+
+    static string Baml(string page) =>
+        Regex.Replace(page.Substring("/sylatec;component/".Length), @"\.xaml$", ".baml");
+
+    [Fact]
+    public void Start_EveryWindowItCreatesHasItsCompiledPage()
+    {
+        // App's StartupUri, then ShowStand's MainWindow field, then MainWindow's dialog fields
+        // (BottomToolDlg first, which has only generated code in the first commit).
+        var startup = Regex.Match(Read("App.xaml"), "StartupUri=\"([^\"]+)\"").Groups[1].Value;
+        Assert.True(Res.ContainsKey(startup.ToLowerInvariant().Replace(".xaml", ".baml")), startup);
+
+        var windows = new List<string> { "ShowStand", "MainWindow" };
+        foreach (var file in new[] { "ShowStand.xaml.cs", "MainWindow.xaml.cs" })
+            foreach (Match m in Regex.Matches(Read(file), @"public\s+[\w.]+\s+\w+\s*=\s*new\s+([\w.]+)\(\);"))
+                windows.Add(m.Groups[1].Value);
+        Assert.Contains("BottomToolDlg", windows);
+
+        foreach (var w in windows.Distinct())
+        {
+            var name = w.StartsWith("sylatec.") ? w : "sylatec." + w;
+            Assert.True(Res.ContainsKey(Baml(PageOf(name))), name + ": " + PageOf(name) + " is not built in");
+        }
+    }
+
+    [Fact]
+    public void EveryPictureCursorAndLanguagePageTheCodeLoadsIsBuiltIn()
+    {
+        var rx = new Regex(@"[""/\\](Images[/\\][\w]+\.(?:png|cur)|Language/[\w-]+\.xaml)""", RegexOptions.IgnoreCase);
+        var wanted = SourceFiles("*.cs").Concat(SourceFiles("*.xaml"))
+            .SelectMany(f => rx.Matches(File.ReadAllText(f)).Cast<Match>())
+            .Select(m => m.Groups[1].Value.Replace('\\', '/').ToLowerInvariant().Replace(".xaml", ".baml"))
+            .Distinct().ToList();
+        Assert.Contains("images/hide_a.png", wanted);
+        // GetResourceDictionary builds its page names: 0 zh-cn, 1 zh-tw, 2 en-us.
+        wanted.AddRange(new[] { "language/zh-cn.baml", "language/zh-tw.baml", "language/en-us.baml" });
+        Assert.Empty(wanted.Where(w => !Res.ContainsKey(w)));
+    }
+
+    [Fact]
+    public void EveryStringKeyTheWindowsReadIsInEachLanguage()
+    {
+        var rx = new Regex(@"\{DynamicResource (\w+)\}|SetResourceReference\([^,]+,\s*""(\w+)""");
+        var keys = SourceFiles("*.cs").Concat(SourceFiles("*.xaml"))
+            .Where(f => !f.Contains(Path.DirectorySeparatorChar + "Language" + Path.DirectorySeparatorChar))
+            .SelectMany(f => rx.Matches(File.ReadAllText(f)).Cast<Match>())
+            .Select(m => m.Groups[1].Success ? m.Groups[1].Value : m.Groups[2].Value).Distinct().ToList();
+        Assert.Contains("Tip_CheckDevice", keys);
+        foreach (var lang in new[] { "zh-cn", "zh-tw", "en-us" })
+        {
+            var dict = Read(Path.Combine("Language", lang + ".xaml"));
+            Assert.Empty(keys.Where(k => !dict.Contains("x:Key=\"" + k + "\"")).Select(k => lang + ":" + k));
+        }
+    }
+
+    [Fact]
+    public void BottomToolDlg_EveryButtonIsJoinedToItsClickHandler()
+    {
+        // Events on the program's own controls are kept by name in the page and joined when it
+        // loads, so each button's Bt*_Click must be named there and exist with that name.
+        var type = Exe.GetType("sylatec.BottomToolDlg");
+        var buttons = type.Fields.Where(f => f.FieldType.FullName == "sylatec.ImageButtonB").Select(f => f.Name).ToList();
+        Assert.Equal(38, buttons.Count);
+        var baml = System.Text.Encoding.UTF8.GetString(Res[Baml(PageOf("sylatec.BottomToolDlg"))]);
+        var handlers = new HashSet<string>(type.Methods.Where(m => m.Parameters.Count == 2
+            && m.Parameters[1].ParameterType.Name == "RoutedEventArgs").Select(m => m.Name));
+        Assert.Empty(buttons.Where(b => !baml.Contains(b + "_Click") || !handlers.Contains(b + "_Click")));
+    }
+
+    [Fact]
+    public void Compare_ImagesCmpAndTheLibrariesLandBesideSylatec()
+    {
+        // BtImgCompare_Click starts StartupPath\ImagesCmp.exe; VideoRecDlg maps RisCaptureLib2.
+        foreach (var f in new[] { "ImagesCmp.exe", "RisCaptureLib2.dll", "Spire.Presentation.dll" })
+            Assert.True(File.Exists(Path.Combine(Out, f)), f + " is not beside sylatec.exe");
+    }
+}
