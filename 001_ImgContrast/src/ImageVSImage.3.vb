@@ -471,7 +471,7 @@ Partial Public Class ImageVSImage
             Next
             If isOpenMainCam Then
 
-                RoatL()
+                RoatR()
 
 
 
@@ -504,7 +504,7 @@ Partial Public Class ImageVSImage
             Next
             If isOpenMainCam Then
 
-                RoatR()
+                RoatL()
 
 
             End If

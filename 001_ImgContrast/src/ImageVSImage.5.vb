@@ -526,7 +526,8 @@ Partial Public Class ImageVSImage
         ' The path is kept in a public field and set before SaveTips is shown. It holds the full
         ' path of the latest snapshot.
         tipsPath = SavePath & "\" & picName
-        BackBmp.Save(tipsPath)
+        ' Mono's GDI+ takes "\" as part of the file name; on Windows the Replace changes nothing.
+        BackBmp.Save(tipsPath.Replace("\"c, IO.Path.DirectorySeparatorChar))
         My.Forms.SaveTips.Show()
     End Sub
 

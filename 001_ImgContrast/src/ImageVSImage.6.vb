@@ -43,8 +43,8 @@ Partial Public Class ImageVSImage
                 '虚线
                 If Not bufBmp Is Nothing Then bufBmp.Dispose()
                 bufBmp = New Bitmap(Me.PanelCam.Width, Me.PanelCam.Height, Imaging.PixelFormat.Format32bppPArgb)
-                ' Lpen is shared, so the dash style stays on for later shapes until case 4 sets it
-                ' back to Solid.
+                ' PanelCam_MouseDown makes a new Lpen on each press, so the dash style lasts for
+                ' this stroke only.
                 Lpen.DashStyle = Drawing2D.DashStyle.Dash
                 Using g As Graphics = Graphics.FromImage(bufBmp)
                     g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
@@ -60,8 +60,9 @@ Partial Public Class ImageVSImage
                 If Not bufBmp Is Nothing Then bufBmp.Dispose()
                 bufBmp = New Bitmap(Me.PanelCam.Width, Me.PanelCam.Height, Imaging.PixelFormat.Format32bppPArgb)
                 Lpen.DashStyle = Drawing2D.DashStyle.Solid
-                ' The arrow end cap also stays on Lpen for every shape drawn afterwards.
-                Lpen.EndCap = Drawing2D.LineCap.ArrowAnchor
+                ' The arrow end cap, too, lasts for this stroke only. It is a custom cap, as Mono's
+                ' GDI+ draws no LineCap.ArrowAnchor.
+                Lpen.CustomEndCap = New Drawing2D.AdjustableArrowCap(4, 4)
                 Using g As Graphics = Graphics.FromImage(bufBmp)
                     g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
                     g.DrawLine(Lpen, startPoint, endPoint)
@@ -734,10 +735,11 @@ Partial Public Class ImageVSImage
         s = Format(Now, "yyyyMMddHHmmss") + ".jpg"
 
 
-        GetBmp.Save(SavePath + "\" + s, Imaging.ImageFormat.Jpeg)
+        ' Mono's GDI+ takes "\" as part of the file name; on Windows the Replace changes nothing.
+        GetBmp.Save((SavePath + "\" + s).Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Jpeg)
 
         ' The ImageList index is taken as the ListView count, so both lists must grow together.
-        ImageList1.Images.Add(GetBmp)
+        ImageList1.Images.Add(GenThumbnail(GetBmp))
         ListView1.Items.Add(s, ListView1.Items.Count)
         ListView1.Items(ListView1.Items.Count - 1).EnsureVisible()
 

@@ -87,12 +87,11 @@ Partial Public Class ImageVSImage
         If ptr <> 0 Then
             gr_All.Clear(Color.FromArgb(50, 50, 50))
             If RoateCount = 0 Or RoateCount = 2 Then
-                ' The bitmap is built over the frame memory at ptr, with a stride of width × 3
-                ' bytes and rows packed with no padding. For example, 1920 wide gives a stride of
-                ' 5760. Its pixels change whenever the camera writes that buffer.
-                bm = New Bitmap(ImgWidth, ImgHeight, ImgWidth * 3, Imaging.PixelFormat.Format24bppRgb, ptr)
+                ' The frame at ptr has a stride of width × 3 bytes, rows packed with no padding.
+                ' For example, 1920 wide gives a stride of 5760. FrameBitmap copies it into bm.
+                bm = FrameBitmap(ImgWidth, ImgHeight, ptr)
             ElseIf RoateCount = 1 Or RoateCount = 3 Then
-                bm = New Bitmap(ImgHeight, ImgWidth, ImgHeight * 3, Imaging.PixelFormat.Format24bppRgb, ptr)
+                bm = FrameBitmap(ImgHeight, ImgWidth, ptr)
             End If
             ' The snapshot is drawn into its own bitmap before the thread starts, so TakePhoto
             ' gets pixels that later frames cannot overwrite. isGetBmp is cleared here, so one
@@ -132,9 +131,38 @@ Partial Public Class ImageVSImage
         PanelCam.CreateGraphics.DrawImage(bm_All, 0, 0, bm_All.Width, bm_All.Height)
         goflag = True
     End Sub
+    ''' <summary>
+    ''' Copies the packed 24-bit frame at src into bm row by row through LockBits, making bm anew
+    ''' only when the size changes. Mono's GDI+ cannot draw a Format24bppRgb bitmap built over
+    ''' outside memory with New Bitmap(w, h, stride, format, ptr); a copy draws the same on Windows.
+    ''' </summary>
+    Private Function FrameBitmap(ByVal w As Integer, ByVal h As Integer, ByVal src As IntPtr) As Bitmap
+        If bm Is Nothing OrElse bm.Width <> w OrElse bm.Height <> h Then bm = New Bitmap(w, h, Imaging.PixelFormat.Format24bppRgb)
+        Dim d As Imaging.BitmapData = bm.LockBits(New Rectangle(0, 0, w, h), Imaging.ImageLockMode.WriteOnly, bm.PixelFormat)
+        Dim row(w * 3 - 1) As Byte
+        For y As Integer = 0 To h - 1
+            Marshal.Copy(src + y * w * 3, row, 0, row.Length)
+            Marshal.Copy(row, 0, d.Scan0 + y * d.Stride, row.Length)
+        Next
+        bm.UnlockBits(d)
+        Return bm
+    End Function
     Private Sub PanelCam_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PanelCam.MouseDoubleClick
         If isOpenMainCam Then
             isGetBmp = True
+        End If
+    End Sub
+    ''' <summary>
+    ''' The left button starts a pan or a stroke: MouseMove, Timer画线 and MouseUp read what is set here.
+    ''' </summary>
+    Private Sub PanelCam_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles PanelCam.MouseDown
+        If e.Button = Windows.Forms.MouseButtons.Left Then
+            左键按下 = True
+            上次坐标 = e.Location
+            startPoint = e.Location
+            mshape = CheckShape()
+            Lpen = New Pen(Color.FromArgb(255 * 透明度 / 100, 颜色), 线宽)
+            Timer画线.Enabled = True
         End If
     End Sub
     Private Sub PanelCam_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles PanelCam.MouseMove
@@ -152,6 +180,7 @@ Partial Public Class ImageVSImage
                     For i = 0 To ScreenType - 1
                         ImgForm(i).Linkage(X_val, Y_val)
                     Next
+                    上次坐标 = e.Location
                 Else
                     处理鼠标移动(e)
                 End If
@@ -486,10 +515,11 @@ Partial Public Class ImageVSImage
     End Sub
 
     ''' <summary>
-    ''' A drag starts when the pointer leaves the list with the left button down. Only the last
-    ''' selected item's path is dragged.
+    ''' A drag starts when the pointer leaves the list with the left button down, or when an item
+    ''' is dragged (Mono raises no MouseLeave while the button is held). Only the last selected
+    ''' item's path is dragged.
     ''' </summary>
-    Private Sub ListView1_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.MouseLeave
+    Private Sub ListView1_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.MouseLeave, ListView1.ItemDrag
         If isMouseDown = False Then Exit Sub
 
         Dim filenamex As String = ""
@@ -550,6 +580,11 @@ Partial Public Class ImageVSImage
             Catch ex As Exception
             End Try
         Next
+        ' The later thumbnails moved up one place; the lists are filled side by side, so each item's
+        ' image index is its own index.
+        For Each lvi As ListViewItem In ListView1.Items
+            lvi.ImageIndex = lvi.Index
+        Next
     End Sub
 
     Private Sub 复制ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 复制ToolStripMenuItem.Click
@@ -571,15 +606,20 @@ Partial Public Class ImageVSImage
         mIndex = ListView1.SelectedItems(0).Index
         For Each lvs As ListViewItem In ListView1.SelectedItems
             oldFilenName = lvs.Text
+            ' The first selected item is the one edited below.
+            Exit For
         Next
         ListView1.SelectedItems(0).BeginEdit()
     End Sub
 
     Private Sub ListView1_AfterLabelEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.LabelEditEventArgs) Handles ListView1.AfterLabelEdit
         newFilenName = e.Label
+        CharIsNormal = True
         '新文件名不允许含有的特殊字符
         If InStr(newFilenName, Chr(63)) > 0 Or InStr(newFilenName, Chr(92)) > 0 Or InStr(newFilenName, Chr(47)) > 0 Or InStr(newFilenName, Chr(42)) > 0 Or InStr(newFilenName, Chr(124)) > 0 Or InStr(newFilenName, Chr(60)) > 0 Or InStr(newFilenName, Chr(62)) > 0 Or InStr(newFilenName, Chr(58)) > 0 Then
             CharIsNormal = False
+            ' The refused name is not left on the item, which still names the file.
+            e.CancelEdit = True
         End If
         If CharIsNormal = True Then
             Dim directoryStr As String = SavePath & "\"

@@ -1,8 +1,10 @@
 Public Class SaveTips
+    ' The strings go in as plain LPStr. A Declare's default for them (VBByRefStr) copies them back
+    ' after the call, and Mono throws doing that for vbNullString.
     Private Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" _
-        (ByVal hwnd As Integer, ByVal lpOperation As String, _
-         ByVal lpFile As String, ByVal lpParameters As String, _
-         ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
+        (ByVal hwnd As Integer, <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpOperation As String, _
+         <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpFile As String, <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpParameters As String, _
+         <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
 
     
     Private Sub Label2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label2.Click
