@@ -8,7 +8,7 @@ ROOT=$PWD
 export DOTNET_CLI_TELEMETRY_OPTOUT=1 DOTNET_NOLOGO=1 MONO_IOMAP=all
 
 need=()
-command -v mono >/dev/null && command -v csc >/dev/null || need+=(mono-devel)
+command -v mono >/dev/null && command -v mcs >/dev/null || need+=(mono-devel)
 command -v xvfb-run >/dev/null || need+=(xvfb xauth)
 command -v gcc >/dev/null || need+=(gcc libc6-dev)
 command -v make >/dev/null || need+=(make)
@@ -51,7 +51,7 @@ pass=0; fail=0
 run_tests() { # $1 = test assembly
   local out; out=$(mktemp)
   set +e
-  xvfb-run -a -s "-screen 0 1600x900x24" mono "$XUNIT" "$1" -noshadow 2>&1 | tee "$out"
+  xvfb-run -a -s "-screen 0 1600x900x24" timeout -k 10 1200 mono "$XUNIT" "$1" -noshadow 2>&1 | tee "$out"
   set -e
   local line; line=$(grep -E 'Total: [0-9]+' "$out" | tail -1)
   local t f e; t=$(sed -E 's/.*Total: ([0-9]+).*/\1/' <<<"$line"); f=$(sed -E 's/.*Failed: ([0-9]+).*/\1/' <<<"$line"); e=$(sed -E 's/.*Errors: ([0-9]+).*/\1/' <<<"$line")
