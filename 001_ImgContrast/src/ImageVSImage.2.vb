@@ -146,7 +146,7 @@ Partial Public Class ImageVSImage
 
 
         Dim boardO As Process
-        For Each boardO In Process.GetProcesses()
+        For Each boardO In Process.GetProcessesByName("CyviRio_Window_2010")
 
             ' CloseMainWindow only asks that process to close its main window. It does not end the
             ' process.
