@@ -28,6 +28,12 @@ Namespace Global.LineType
             If ClickEvent IsNot Nothing Then ClickEvent(LinType.ToString(), e)
         End Sub
 
+        ' The background is cleared here rather than painted through the parent, whose Paint
+        ' handler refreshes these swatches again.
+        Protected Overrides Sub OnPaintBackground(ByVal e As PaintEventArgs)
+            e.Graphics.Clear(If(Parent IsNot Nothing, Parent.BackColor, SystemColors.Control))
+        End Sub
+
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             MyBase.OnPaint(e)
             Dim g As Graphics = e.Graphics
