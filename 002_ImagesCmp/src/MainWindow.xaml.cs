@@ -244,9 +244,6 @@ namespace ImagesCmp
                 CmpItem cmpD = (CmpItem)tempcnv.FindName("ctlCmpScreen0");
                 if (cmpD != null)
                 {
-                    // The first pane becomes the selection, so the pane that shows the border is
-                    // the one that shots, undo and clear act on.
-                    global.ScreenId = 0;
                     cmpD.CamPanel.BorderThickness = new Thickness(1, 1, 1, 1);
                 }
             }

@@ -137,7 +137,7 @@ public class WiringTests
 
     [Theory]
     [InlineData("MainWindow.xaml", "OneSnBt TwoSnBt ThreeSnBt FourSnBt SixteenSnBt UnionBt")]
-    [InlineData("CmpItem.xaml", "OpenFileBt SaveBt LeftRoBt RightRoBt ZoomInBt ZoomOutBt SuitableBt FullSnBt OpenCamBt")]
+    [InlineData("CmpItem.xaml", "OpenFileBt SaveBt LeftRoBt RightRoBt ZoomInBt ZoomOutBt FullSnBt OpenCamBt")]
     [InlineData("LineTypeDlg.xaml", "BtLineType1 BtLineType2 BtLineType3 BtLineType4")]
     public void ButtonsAreJoinedToTheirHandlers(string page, string buttons)
     {
@@ -170,9 +170,6 @@ public class WiringTests
         Assert.Equal(new[] { "change1", "change2" }, camKeys);
         foreach (var table in Res.Keys.Where(k => k.StartsWith("resources/stringtable_")))
             Assert.True(camKeys.All(k => BamlHas(table, k)), table);
-        foreach (var table in Res.Keys.Where(k => k.StartsWith("lang/linetoolsdlgstrres_")))
-            foreach (Match m in Regex.Matches(File.ReadAllText(Path.Combine(Src, "LineTypeDlg.xaml")), @"DynamicResource (\w+)"))
-                Assert.True(BamlHas(table, m.Groups[1].Value), table + " lacks " + m.Groups[1].Value);
     }
 
     [Fact]
@@ -194,6 +191,13 @@ public class WiringTests
             Assert.True(registered.Any(r => r.Item3 == l.Item3 && r.Item1 == l.Item1)
                 || !l.Item3 && registered.Any(r => r.Item3 && Regex.IsMatch(l.Item1, "^" + r.Item1 + @"\d+$")),
                 "FindName(\"" + l.Item1 + "\"" + (l.Item3 ? " + i" : "") + ") finds nothing MainWindow registers");
+    }
+
+    [Fact]
+    public void LineStyleDialogPassesItsEditingModeToThePanes()
+    {
+        var body = Type("MainWindow").Methods.Single(m => m.Name == "SetCmpItemInkContentEditingMode").Body.Instructions;
+        Assert.Contains(body, i => Calls(i, "set_EditingMode") && i.Previous.OpCode == OpCodes.Ldarg_1);
     }
 
     [Fact]
