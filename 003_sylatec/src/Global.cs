@@ -437,6 +437,8 @@ namespace sylatec
         /// </summary>
         public static void PlaySound()
         {
+            // No sound file ships with the program, so the system's own sound for the event is played.
+            System.Media.SystemSounds.Asterisk.Play();
         }
 
         /// <summary>

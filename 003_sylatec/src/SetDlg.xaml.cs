@@ -490,6 +490,7 @@ namespace sylatec
                 ImgFolderTexBox.Text = global.ImagesFolder;
                 FormatCbBox.SelectedIndex = global.FileFormat;
                 OcrFormatCbBox.SelectedIndex = global.OcrOutFormat;
+                LoadOcrLanguage();
             }
             catch (Exception)
             {

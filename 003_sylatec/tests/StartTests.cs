@@ -1,7 +1,8 @@
 // WPF cannot run here, so these tests follow the start (App -> ShowStand -> MainWindow ->
 // BottomToolDlg) through what the build produced: sylatec.exe's IL (Mono.Cecil), its compiled
 // pages and resources (sylatec.g.resources), and the source it was built from. Each fails when a
-// window, picture or string the start loads is missing, or a toolbar button loses its handler.
+// window, picture or string the start loads is missing, a handler is joined to nothing, or a list
+// shows another property than the one the code fills.
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -19,6 +20,10 @@ public class StartTests
     static readonly string Out = Path.Combine(Src, "bin", "Debug", "net48");
     static readonly ModuleDefinition Exe = ModuleDefinition.ReadModule(Path.Combine(Out, "sylatec.exe"));
     static readonly Dictionary<string, byte[]> Res = ReadResources();
+    // Every method the program's code hooks or calls, as "Type::Method".
+    static readonly HashSet<string> Called = new HashSet<string>(Exe.Types.SelectMany(t => t.Methods)
+        .Where(m => m.HasBody).SelectMany(m => m.Body.Instructions).Select(i => i.Operand)
+        .OfType<MethodReference>().Select(m => m.DeclaringType.FullName + "::" + m.Name));
 
     static string FindSrc()
     {
@@ -114,17 +119,37 @@ public class StartTests
     }
 
     [Fact]
-    public void BottomToolDlg_EveryButtonIsJoinedToItsClickHandler()
+    public void EveryHandlerOfTheWindowsTheProgramOpensIsJoined()
     {
-        // Events on the program's own controls are kept by name in the page and joined when it
-        // loads, so each button's Bt*_Click must be named there and exist with that name.
-        var type = Exe.GetType("sylatec.BottomToolDlg");
-        var buttons = type.Fields.Where(f => f.FieldType.FullName == "sylatec.ImageButtonB").Select(f => f.Name).ToList();
-        Assert.Equal(38, buttons.Count);
-        var baml = System.Text.Encoding.UTF8.GetString(Res[Baml(PageOf("sylatec.BottomToolDlg"))]);
-        var handlers = new HashSet<string>(type.Methods.Where(m => m.Parameters.Count == 2
-            && m.Parameters[1].ParameterType.Name == "RoutedEventArgs").Select(m => m.Name));
-        Assert.Empty(buttons.Where(b => !baml.Contains(b + "_Click") || !handlers.Contains(b + "_Click")));
+        // A handler is joined when its page names it (events of the program's own controls are
+        // joined by name when the page loads) or when code hooks or calls it (the page's generated
+        // Connect, or the program's own code). PaintToolDlg and GuangXueDlg are never opened.
+        var windows = Exe.Types.Where(t => t.Methods.Any(m => m.Name == "InitializeComponent")
+            && t.Name != "PaintToolDlg" && t.Name != "GuangXueDlg").ToList();
+        Assert.Contains(windows, t => t.Name == "BottomToolDlg");
+        // WndProc too: ShowStand's closes the OCR progress dialog, BottomToolDlg's takes the
+        // device's messages.
+        var unjoined = windows.SelectMany(t => t.Methods.Where(m => m.Name == "WndProc" || m.Parameters.Count == 2
+                && m.Parameters[0].ParameterType.FullName == "System.Object"
+                && m.Parameters[1].ParameterType.Name.EndsWith("EventArgs"))
+            .Where(m => !Called.Contains(t.FullName + "::" + m.Name)
+                && !System.Text.Encoding.UTF8.GetString(Res[Baml(PageOf(t.FullName))]).Contains(m.Name))
+            .Select(m => t.Name + "." + m.Name));
+        Assert.Empty(unjoined);
+    }
+
+    [Fact]
+    public void ImageLists_ShowTheThumbnailsTheCodeFillsIn()
+    {
+        // The shot, OCR and slide lists hold PreviewPhoto items; their pictures show its thumbnail
+        // (an OCR result's ImagePath is a document, not a picture).
+        var props = Exe.GetType("PreviewPhoto").Properties.Where(p => p.PropertyType.Name == "ImageSource"
+            && Called.Contains("PreviewPhoto::" + p.SetMethod.Name)).Select(p => p.Name).ToList();
+        foreach (var page in new[] { "ImageListDlg.xaml", "PPTShowDlg.xaml", "PPTListDlg.xaml" })
+        {
+            var bound = Regex.Match(Read(page), @"Source=""\{Binding (\w+)\}""").Groups[1].Value;
+            Assert.True(props.Contains(bound), page + " shows " + bound);
+        }
     }
 
     [Fact]

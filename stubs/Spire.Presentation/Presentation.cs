@@ -89,10 +89,10 @@ namespace Spire.Presentation.Collections
 
 namespace Spire.Presentation.Drawing
 {
-    public static class SlideRenderer
+    internal static class SlideRenderer
     {
         /// <summary>A white picture of the slide's size.</summary>
-        public static System.Drawing.Image Blank(int width, int height)
+        internal static System.Drawing.Image Blank(int width, int height)
         {
             System.Drawing.Bitmap bmp = new System.Drawing.Bitmap(width, height);
             using (System.Drawing.Graphics g = System.Drawing.Graphics.FromImage(bmp))
