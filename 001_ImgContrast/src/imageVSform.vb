@@ -92,7 +92,7 @@ Namespace Global.imageVSform
 
         Private Sub NewCanvas()
             If 画布 IsNot Nothing Then 画布.Dispose()
-            画布 = New Bitmap(图片.Width, 图片.Height, Imaging.PixelFormat.Format32bppPArgb)
+            画布 = New Bitmap(图片.Width, 图片.Height, Imaging.PixelFormat.Format32bppArgb)
         End Sub
 
         Private Function 同目录图片() As List(Of String)
@@ -230,7 +230,8 @@ Namespace Global.imageVSform
             pen.StartCap = LineCap.Round
             pen.EndCap = LineCap.Round
             pen.LineJoin = LineJoin.Round
-            If 形状 = 3 Then pen.DashStyle = DashStyle.Dash
+            '虚线两端不加圆头：Mono 会把圆头加在每一段上，把空隙填满
+            If 形状 = 3 Then pen.DashStyle = DashStyle.Dash : pen.StartCap = LineCap.Flat : pen.EndCap = LineCap.Flat
             If 形状 = 4 Then pen.CustomEndCap = New AdjustableArrowCap(4, 4)
             Return pen
         End Function
