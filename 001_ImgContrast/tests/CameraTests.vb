@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports ImgContrast
 
 ''' <summary>
@@ -6,50 +5,18 @@ Imports ImgContrast
 ''' (stubs/): two test cameras whose moving picture has a red block at its top left.
 ''' </summary>
 Public Class CameraTests
-    Implements IDisposable
-
-    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
-    Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "imgcam" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly form As ImageVSImage
+    Inherits FormFixture
 
     Public Sub New()
-        Directory.CreateDirectory(Path.Combine(dir, "pics"))
-        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", dir)
-        File.WriteAllText(Path.Combine(dir, "bribevan.ini"), "[Set]" & vbLf & "FolderPath=" & Path.Combine(dir, "pics") & vbLf)
-        form = New ImageVSImage()
-        form.Show()
-        ' TimerInit lays out the panes; Timer_check finds the cameras.
-        WaitFor(Function() Not CType(F("TimerInit"), Timer).Enabled AndAlso CInt(F("DevCount")) > 0)
+        MyBase.New("imgcam")
+        WriteIni()
+        ShowForm(New ImageVSImage(), cameras:=True)
     End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        form.Close()
-        form.Dispose()
-        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Nothing)
-        Try : Directory.Delete(dir, True) : Catch : End Try
-    End Sub
-
-    Private Function F(name As String, Optional o As Object = Nothing) As Object
-        If o Is Nothing Then o = form
-        Dim fi = o.GetType().GetField(name, Flags)
-        If fi IsNot Nothing Then Return fi.GetValue(o)
-        Return o.GetType().GetProperty(name, Flags).GetValue(o)
-    End Function
 
     Private Sub Click(name As String)
         CallByName(F(name), "PerformClick", CallType.Method)
         WaitFor(Function() False, 0.2)
     End Sub
-
-    Private Shared Function WaitFor(cond As Func(Of Boolean), Optional seconds As Double = 5) As Boolean
-        Dim t = Date.Now
-        Do
-            Application.DoEvents()
-            If cond() Then Return True
-            Threading.Thread.Sleep(10)
-        Loop While (Date.Now - t).TotalSeconds < seconds
-        Return False
-    End Function
 
     Private Function Cam() As Panel
         Return CType(F("PanelCam"), Panel)
@@ -74,10 +41,6 @@ Public Class CameraTests
     Private Function IsRed(x As Integer, y As Integer) As Boolean
         Dim c = Frame().GetPixel(x, y)
         Return c.R > 200 And c.G < 60 And c.B < 60
-    End Function
-
-    Private Function Pane(i As Integer) As imageVSform.imageVSform
-        Return CType(F("ImgForm"), imageVSform.imageVSform())(i)
     End Function
 
     Private Sub Open()
@@ -140,7 +103,7 @@ Public Class CameraTests
         End Using
         Dim e As New DragEventArgs(New DataObject(DataFormats.Text, pic), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
         Dim p = Pane(CInt(F("VideoFormID")))
-        p.GetType().GetMethod("OnDragDrop", Flags).Invoke(p, {e})
+        Call_(p, "OnDragDrop", e)
         Assert.False(Cam().Visible)
         Assert.False(CBool(F("isOpenMainCam")))
         WaitFor(Function() False, 0.3)

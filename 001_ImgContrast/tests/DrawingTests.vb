@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports ImgContrast
 
 ''' <summary>
@@ -7,50 +6,19 @@ Imports ImgContrast
 ''' is the default instance, as SaveTips reads it.
 ''' </summary>
 Public Class DrawingTests
-    Implements IDisposable
-
-    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
-    Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "imgdraw" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly pics As String = Path.Combine(dir, "pics")
-    Private ReadOnly form As ImageVSImage
+    Inherits FormFixture
 
     Public Sub New()
-        Directory.CreateDirectory(pics)
-        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", dir)
-        File.WriteAllText(Path.Combine(dir, "bribevan.ini"), "[Set]" & vbLf & "FolderPath=" & pics & vbLf)
-        For Each c In {("a.png", Color.Red), ("b.png", Color.Lime), ("c.png", Color.Blue)}
-            Using b As New Bitmap(200, 150)
-                Using g = Graphics.FromImage(b)
-                    g.Clear(c.Item2)
-                End Using
-                b.Save(Path.Combine(pics, c.Item1))
-            End Using
-        Next
-        Dim forms = GetType(ImageVSImage).Assembly.GetType("ImgContrast.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-        form = CType(forms.GetType().GetProperty("ImageVSImage").GetValue(forms), ImageVSImage)
-        form.Show()
-        WaitFor(Function() Not CType(F("TimerInit"), Timer).Enabled AndAlso CInt(F("DevCount")) > 0)
+        MyBase.New("imgdraw")
+        WriteIni()
+        MakePictures(150)
+        ShowForm(DefaultForm(), cameras:=True)
     End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        ' closing stops the camera first
-        If Not form.IsDisposed Then form.Close()
-        form.Dispose()
-        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Nothing)
-        Try : Directory.Delete(dir, True) : Catch : End Try
-    End Sub
-
-    Private Function F(name As String, Optional o As Object = Nothing) As Object
-        If o Is Nothing Then o = form
-        Dim fi = o.GetType().GetField(name, Flags)
-        If fi IsNot Nothing Then Return fi.GetValue(o)
-        Return o.GetType().GetProperty(name, Flags).GetValue(o)
-    End Function
 
     ''' <summary>Raises a control's protected event method, as a click or mouse would.</summary>
     Private Sub Fire(ctrl As Object, method As String, e As EventArgs)
         If TypeOf ctrl Is String Then ctrl = F(CStr(ctrl))
-        ctrl.GetType().GetMethod(method, Flags, Nothing, {e.GetType()}, Nothing).Invoke(ctrl, {e})
+        Call_(ctrl, method, e)
         WaitFor(Function() False, 0.1)
     End Sub
 
@@ -70,20 +38,6 @@ Public Class DrawingTests
         Next
         Fire("PanelCam", "OnMouseUp", Mouse(pts.Last().X, pts.Last().Y))
     End Sub
-
-    Private Shared Function WaitFor(cond As Func(Of Boolean), Optional seconds As Double = 5) As Boolean
-        Dim t = Date.Now
-        Do
-            Application.DoEvents()
-            If cond() Then Return True
-            Threading.Thread.Sleep(10)
-        Loop While (Date.Now - t).TotalSeconds < seconds
-        Return False
-    End Function
-
-    Private Function Pane(i As Integer) As imageVSform.imageVSform
-        Return CType(F("ImgForm"), imageVSform.imageVSform())(i)
-    End Function
 
     Private Sub OpenCamera()
         CallByName(F("ToolStripButton56"), "PerformClick", CallType.Method)

@@ -1,54 +1,16 @@
-Imports System.Reflection
 Imports ImgContrast
-
-' WinForms under Mono: one form at a time.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
 ''' Issue 2: start, pane layout, the image pane's jobs, linkage, drawing and language, through the
 ''' form's own handlers.
 ''' </summary>
 Public Class ImageVSImageTests
-    Implements IDisposable
-
-    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
-    Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "imgcmp" & Guid.NewGuid().ToString("N"))
-    Private form As ImageVSImage
+    Inherits FormFixture
 
     Public Sub New()
-        ' The form reads %APPDATA%\bribevan.ini; on Mono AppData is XDG_CONFIG_HOME.
-        Directory.CreateDirectory(Path.Combine(dir, "pics"))
-        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", dir)
-        For Each c In {("a.png", Color.Red), ("b.png", Color.Lime), ("c.png", Color.Blue)}
-            Using b As New Bitmap(200, 100)
-                Using g = Graphics.FromImage(b)
-                    g.Clear(c.Item2)
-                End Using
-                b.Save(Path.Combine(dir, "pics", c.Item1))
-            End Using
-        Next
+        MyBase.New("imgcmp")
+        MakePictures(100)
     End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        If form IsNot Nothing Then form.Dispose()
-        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Nothing)
-        Try : Directory.Delete(dir, True) : Catch : End Try
-    End Sub
-
-    Private Sub WriteIni(lang As Integer)
-        File.WriteAllText(Path.Combine(dir, "bribevan.ini"), "[Set]" & vbLf & "FolderPath=" & Path.Combine(dir, "pics") & vbLf & "pLangusge=" & lang & vbLf)
-    End Sub
-
-    Private Shared Function GetF(o As Object, name As String) As Object
-        Dim t = o.GetType()
-        Dim f = t.GetField(name, Flags)
-        If f IsNot Nothing Then Return f.GetValue(o)
-        Return t.GetProperty(name, Flags).GetValue(o)
-    End Function
-
-    Private Shared Function Call_(o As Object, name As String, ParamArray args() As Object) As Object
-        Return o.GetType().GetMethod(name, Flags).Invoke(o, args)
-    End Function
 
     Private Sub Click(handler As String)
         Call_(form, handler, form, EventArgs.Empty)
@@ -64,16 +26,15 @@ Public Class ImageVSImageTests
     ''' <summary>Shows the form as the program does, waits for its one-shot init timer.</summary>
     Private Sub Start(Optional lang As Integer = 0)
         WriteIni(lang)
-        form = New ImageVSImage()
-        form.Show()
-        Dim t = Date.Now
-        While CType(GetF(form, "TimerInit"), Timer).Enabled And (Date.Now - t).TotalSeconds < 5
-            Pump()
-        End While
+        ShowForm(New ImageVSImage())
     End Sub
 
-    Private Function Pane(i As Integer) As imageVSform.imageVSform
-        Return CType(GetF(form, "ImgForm"), imageVSform.imageVSform())(i)
+    ''' <summary>Starts on the one-pane layout with a picture of the folder dropped on it.</summary>
+    Private Function OnePane(file As String) As imageVSform.imageVSform
+        Start()
+        Click("PictureBox6_Click")
+        Drop(Pane(0), Path.Combine(pics, file))
+        Return Pane(0)
     End Function
 
     Private Function Panes() As List(Of Control)
@@ -113,8 +74,8 @@ Public Class ImageVSImageTests
         form = CType(app.GetProperty("MainForm", Flags).GetValue(a), ImageVSImage)
         form.Show()
         Pump()
-        Assert.Equal(Path.Combine(dir, "pics"), CStr(GetF(form, "SavePath")))
-        Assert.Equal(3, CType(GetF(form, "ListView1"), ListView).Items.Count)
+        Assert.Equal(Path.Combine(dir, "pics"), CStr(F("SavePath")))
+        Assert.Equal(3, CType(F("ListView1"), ListView).Items.Count)
         Assert.NotEmpty(Panes())
     End Sub
 
@@ -133,27 +94,24 @@ Public Class ImageVSImageTests
 
     <Fact>
     Public Sub PaneOpensZoomsRotatesFitsPansAndSteps()
-        Start()
-        Click("PictureBox6_Click")
-        Dim p = Pane(0)
-        Drop(p, Path.Combine(dir, "pics", "b.png"))
+        Dim p = OnePane("b.png")
         Pump()
         Assert.Equal(Color.Lime.ToArgb(), CenterColor(p))
-        Dim fit = CDbl(GetF(p, "比例"))
+        Dim fit = CDbl(F("比例", p))
         Click("ToolStripButton1_Click")
-        Assert.True(CDbl(GetF(p, "比例")) > fit)
+        Assert.True(CDbl(F("比例", p)) > fit)
         Click("ToolStripButton2_Click")
         Click("ToolStripButton2_Click")
-        Assert.True(CDbl(GetF(p, "比例")) < fit)
+        Assert.True(CDbl(F("比例", p)) < fit)
         Click("ToolStripButton5_Click")
-        Assert.Equal(1.0, CDbl(GetF(p, "比例")))
+        Assert.Equal(1.0, CDbl(F("比例", p)))
         Click("ToolStripButton6_Click")
-        Assert.Equal(fit, CDbl(GetF(p, "比例")), 6)
+        Assert.Equal(fit, CDbl(F("比例", p)), 6)
         Click("ToolStripButton3_Click")
-        Assert.Equal(100, CType(GetF(p, "图片"), Bitmap).Width)
-        Dim o = CType(GetF(p, "偏移"), PointF)
+        Assert.Equal(100, CType(F("图片", p), Bitmap).Width)
+        Dim o = CType(F("偏移", p), PointF)
         Drag(p, 100, 100, 130, 90)
-        Assert.Equal(New PointF(o.X + 30, o.Y - 10), CType(GetF(p, "偏移"), PointF))
+        Assert.Equal(New PointF(o.X + 30, o.Y - 10), CType(F("偏移", p), PointF))
         Click("ToolStripButton8_Click")
         Assert.Equal(Color.Blue.ToArgb(), CenterColor(p))
         Click("ToolStripButton7_Click")
@@ -168,18 +126,15 @@ Public Class ImageVSImageTests
         Drop(Pane(0), Path.Combine(dir, "pics", "a.png"))
         Drop(Pane(1), Path.Combine(dir, "pics", "b.png"))
         Click("PictureBox联动_Click")
-        Dim o0 = CType(GetF(Pane(0), "偏移"), PointF), o1 = CType(GetF(Pane(1), "偏移"), PointF)
+        Dim o0 = CType(F("偏移", Pane(0)), PointF), o1 = CType(F("偏移", Pane(1)), PointF)
         Drag(Pane(0), 50, 50, 90, 70)
-        Assert.Equal(New PointF(o0.X + 40, o0.Y + 20), CType(GetF(Pane(0), "偏移"), PointF))
-        Assert.Equal(New PointF(o1.X + 40, o1.Y + 20), CType(GetF(Pane(1), "偏移"), PointF))
+        Assert.Equal(New PointF(o0.X + 40, o0.Y + 20), CType(F("偏移", Pane(0)), PointF))
+        Assert.Equal(New PointF(o1.X + 40, o1.Y + 20), CType(F("偏移", Pane(1)), PointF))
     End Sub
 
     <Fact>
     Public Sub PenDrawsOnPaneAndDeleteClears()
-        Start()
-        Click("PictureBox6_Click")
-        Dim p = Pane(0)
-        Drop(p, Path.Combine(dir, "pics", "c.png"))
+        Dim p = OnePane("c.png")
         Click("PictureBox画笔1_Click")
         Dim y = p.Height \ 2
         Drag(p, p.Width \ 2 - 40, y, p.Width \ 2 + 40, y)
@@ -193,10 +148,10 @@ Public Class ImageVSImageTests
     Public Sub LanguageFromIniSetsTexts()
         Dim isChinese = Function(s As String) s.Any(Function(ch) ch >= ChrW(&H4E00) And ch <= ChrW(&H9FFF))
         Start(2)
-        Dim en = CType(GetF(form, "ToolStripButton49"), ToolStripItem).Text
+        Dim en = CType(F("ToolStripButton49"), ToolStripItem).Text
         form.Dispose()
         Start(0)
-        Dim zh = CType(GetF(form, "ToolStripButton49"), ToolStripItem).Text
+        Dim zh = CType(F("ToolStripButton49"), ToolStripItem).Text
         Assert.False(isChinese(en))
         Assert.True(isChinese(zh))
     End Sub
