@@ -46,7 +46,6 @@ build_001
 [ -f 003_sylatec/src/sylatec.csproj ] && dotnet build 003_sylatec/src/sylatec.csproj -nologo -v q
 
 # ---- tests ----
-XUNIT=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe 2>/dev/null || true)
 pass=0; fail=0
 run_tests() { # $1 = test assembly
   local out; out=$(mktemp)
@@ -60,6 +59,7 @@ run_tests() { # $1 = test assembly
 for p in 001_ImgContrast/tests/*.vbproj 002_ImagesCmp/tests/*.csproj 003_sylatec/tests/*.csproj; do
   [ -f "$p" ] || continue
   dotnet build "$p" -nologo -v q
+  XUNIT=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe 2>/dev/null || true)
   d=$(dirname "$p")/bin/Debug/net48
   natives "$d"
   run_tests "$d/$(basename "${p%.*}").dll"
