@@ -613,7 +613,8 @@ Partial Public Class ImageVSImage
     End Sub
 
     Private Sub ListView1_AfterLabelEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.LabelEditEventArgs) Handles ListView1.AfterLabelEdit
-        newFilenName = e.Label
+        ' Mono's label editor keeps the line break of Enter in the label: the file and the item take the name without it.
+        newFilenName = Replace(e.Label, vbLf, "")
         CharIsNormal = True
         '新文件名不允许含有的特殊字符
         If InStr(newFilenName, Chr(63)) > 0 Or InStr(newFilenName, Chr(92)) > 0 Or InStr(newFilenName, Chr(47)) > 0 Or InStr(newFilenName, Chr(42)) > 0 Or InStr(newFilenName, Chr(124)) > 0 Or InStr(newFilenName, Chr(60)) > 0 Or InStr(newFilenName, Chr(62)) > 0 Or InStr(newFilenName, Chr(58)) > 0 Then
@@ -630,6 +631,7 @@ Partial Public Class ImageVSImage
                 Rename(directoryStr & oldFilenName, directoryStr & newFilenName)
 
             End If
+            If newFilenName <> e.Label Then e.CancelEdit = True : ListView1.Items(e.Item).Text = newFilenName
         End If
     End Sub
 

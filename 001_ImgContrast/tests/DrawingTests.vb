@@ -208,6 +208,16 @@ Public Class DrawingTests
     End Sub
 
     <Fact>
+    Public Sub RenameWithEnterLineBreakTakesNameWithoutIt()
+        Dim item = List().Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "c.png")
+        item.Selected = True
+        CallByName(F("重命名ToolStripMenuItem"), "PerformClick", CallType.Method)
+        Fire(List(), "OnAfterLabelEdit", New LabelEditEventArgs(item.Index, "renamed.png" & vbLf))
+        Assert.Equal({"a.png", "b.png", "renamed.png"}, Directory.GetFiles(pics).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(n) n).ToArray())
+        Assert.Equal("renamed.png", item.Text)
+    End Sub
+
+    <Fact>
     Public Sub ListButtonHidesListAndCloseWritesStartIni()
         CallByName(F("Button2"), "PerformClick", CallType.Method)
         Assert.False(List().Visible)
