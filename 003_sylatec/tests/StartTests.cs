@@ -10,6 +10,7 @@ using System.IO;
 using System.Linq;
 using System.Resources;
 using System.Text.RegularExpressions;
+using System.Xml.Linq;
 using Mono.Cecil;
 using Mono.Cecil.Cil;
 using Xunit;
@@ -150,6 +151,26 @@ public class StartTests
             var bound = Regex.Match(Read(page), @"Source=""\{Binding (\w+)\}""").Groups[1].Value;
             Assert.True(props.Contains(bound), page + " shows " + bound);
         }
+    }
+
+    [Fact]
+    public void PictureButtonsWithNeitherPictureNorText_StillHaveAClickableSize()
+    {
+        // ZoomDlg's, VideoRecDlg's and MainWindow's CloseImgBt are sized by their style alone.
+        var styles = XDocument.Parse(Read("Themes/Generic.xaml")).Descendants().Where(e => e.Name.LocalName == "Style");
+        foreach (var type in new[] { "ImageButtonB", "OnlyImageBt", "OnlyImageBtB" })
+        {
+            var setters = styles.Single(s => (string)s.Attribute("TargetType") == "{x:Type local:" + type + "}").Elements()
+                .ToDictionary(e => (string)e.Attribute("Property"), e => (string)e.Attribute("Value"));
+            Assert.True(double.Parse(setters["MinWidth"]) > 0 && double.Parse(setters["MinHeight"]) > 0, type);
+        }
+    }
+
+    [Fact]
+    public void SecondCameraWindow_IsShownAndHiddenOnlyByAssistBt()
+    {
+        // AssistBt_Click sets Visibility on it: a close box of its own would leave a closed window.
+        Assert.Equal("None", (string)XDocument.Parse(Read("AssistCamDlg.xaml")).Root.Attribute("WindowStyle"));
     }
 
     [Fact]
