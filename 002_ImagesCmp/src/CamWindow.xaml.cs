@@ -549,7 +549,14 @@ namespace ImagesCmp
             CFLAG = 1000;
             // Cleared before closing so that no paint still in the queue writes to the bitmap.
             isOpenCameraA = false;
-            CloseDevice();
+            if (!isWifiCamera)
+            {
+                CloseDevice();
+            }
+            else
+            {
+                CloseWfCamera();
+            }
         }
 
         private void TitleTop_MouseDown(object sender, MouseButtonEventArgs e)
@@ -586,7 +593,7 @@ namespace ImagesCmp
             String vPath = Environment.GetFolderPath(Environment.SpecialFolder.Personal) + "\\boardFileTest\\" + vTimeStr + ".jpg";
             // The native call takes bytes, so the path is encoded in the system ANSI code page.
             byte[] vPathBuf = Encoding.Default.GetBytes(vPath);
-            SetFormatType(0);
+            SetFormatType(1);
             System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(vPath));
             CaptureFromPreview(vPathBuf);
             // Owner must be a MainWindow, or this cast throws.
@@ -598,7 +605,14 @@ namespace ImagesCmp
         {
             CFLAG = 1000;
             isOpenCameraA = false;
-            CloseDevice();
+            if (!isWifiCamera)
+            {
+                CloseDevice();
+            }
+            else
+            {
+                CloseWfCamera();
+            }
             image1.Source = null;
             MainWindow ParentWin = (MainWindow)Owner;
             ParentWin.OpenWidth = OpenWidth;
