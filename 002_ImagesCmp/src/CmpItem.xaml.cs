@@ -228,7 +228,7 @@ namespace ImagesCmp
             }
             else
             {
-                pScalePH = tmpWidth / pw * ph;
+                pScalePH = tmpWidth / ph * pw;
             }
 
             // Example: area 800x600, image 1600x900: pScalePW=800, pScalePH=600, FitScale90=0.75.
@@ -476,7 +476,10 @@ namespace ImagesCmp
                     FileStream oldfs = File.Open(srcpath, FileMode.Open);
 
                     System.Drawing.Image iamgeSrc;
-                    iamgeSrc = System.Drawing.Image.FromStream(oldfs);
+                    using (System.Drawing.Image decodedSrc = System.Drawing.Image.FromStream(oldfs))
+                    {
+                        iamgeSrc = new System.Drawing.Bitmap(decodedSrc);
+                    }
                     oldfs.Close();
                     // The source is turned to match the on-screen rotation before merging: count 1
                     // is 90 degrees, 2 is 180 and 3 is 270, all clockwise like RotateTransform.
@@ -497,7 +500,10 @@ namespace ImagesCmp
                     //标注层生成的图片  
                     System.Drawing.Image iamgePanel;
                     FileStream fs = File.Open(savePath, FileMode.Open);
-                    iamgePanel = System.Drawing.Image.FromStream(fs);
+                    using (System.Drawing.Image decodedPanel = System.Drawing.Image.FromStream(fs))
+                    {
+                        iamgePanel = new System.Drawing.Bitmap(decodedPanel);
+                    }
                     fs.Close();
                     //合并后的图片对象  
                     System.Drawing.Image iamgeCombined = new System.Drawing.Bitmap(iamgeSrc.Width, iamgeSrc.Height);
