@@ -19,17 +19,16 @@ namespace ImagesCmp
         }
 
         /// <summary>
-        /// Registered under the name "ImageWidthProperty" rather than "ImageWidth", so XAML
-        /// bindings and templates have to use that exact name. It defaults to NaN, which WPF sizing
-        /// treats as automatic.
+        /// Registered as "ImageWidth", the name that XAML bindings and templates use. It defaults
+        /// to NaN, which WPF sizing treats as automatic.
         /// </summary>
-        public static readonly DependencyProperty ImageWidthProperty = DependencyProperty.Register("ImageWidthProperty",typeof(Double),typeof(OnlyImageBtB),new PropertyMetadata(Double.NaN));
+        public static readonly DependencyProperty ImageWidthProperty = DependencyProperty.Register("ImageWidth",typeof(Double),typeof(OnlyImageBtB),new PropertyMetadata(Double.NaN));
         public double ImageWidth
         {
             get { return (double)this.GetValue(ImageWidthProperty); }
             set { this.SetValue(ImageWidthProperty, value); }
         }
-        public static readonly DependencyProperty ImageHeightProperty = DependencyProperty.Register("ImageHeightProperty", typeof(Double), typeof(OnlyImageBtB), new PropertyMetadata(Double.NaN));
+        public static readonly DependencyProperty ImageHeightProperty = DependencyProperty.Register("ImageHeight", typeof(Double), typeof(OnlyImageBtB), new PropertyMetadata(Double.NaN));
         public double ImageHeight
         {
             get { return (double)this.GetValue(ImageHeightProperty); }
