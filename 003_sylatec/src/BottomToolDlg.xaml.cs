@@ -2402,12 +2402,16 @@ namespace sylatec
             mMainWindow.GetResultImage(filePaintPath);
 
             // The frame is captured in format 0 to match cam.jpg. FileFormat is restored before
-            // SavePaintImage, so the merged output uses the chosen format. In image mode no new
-            // frame is captured.
+            // SavePaintImage, so the merged output uses the chosen format. In image mode the opened
+            // file is copied to cam.jpg instead of a new frame.
             CameraHelp.SetFormatType(0);
             if (!@global.isImageMode)
             {
                 CameraHelp.CaptureFromPreview(camPath);
+            }
+            else
+            {
+                File.Copy(@global.OpenImgPath, fileCamPath, true);
             }
             CameraHelp.SetFormatType(@global.FileFormat);
             CameraHelp.SavePaintImage(camPath, mPaintPagePath, mImgSavePath);

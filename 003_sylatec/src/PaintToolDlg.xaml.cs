@@ -580,10 +580,12 @@ namespace sylatec
 
             // GetResultImage gets paint.png, and in camera mode the preview frame is captured to
             // cam.jpg. Both happen before SavePaintImage receives all three paths. In image mode
-            // no frame is captured.
+            // the opened file is copied to cam.jpg instead.
             mMainWindow.GetResultImage(defalutName1);
             if (global.isImageMode == false)
                 CameraHelp.CaptureFromPreview(bytes);
+            else
+                File.Copy(global.OpenImgPath, defalutName, true);
 
             CameraHelp.SavePaintImage(bytes, bytes1, bytes2);
             string path = global.ImgSavePath;
