@@ -411,6 +411,7 @@ namespace ImagesCmp
             // A wired camera takes precedence; the wireless camera is tried only when no wired
             // device is found, and with neither the list stays unchanged.
             int vRCount = GetDeviceCount();
+            isWifiCamera = false;
             if (vRCount <= 0)
             {
                 int rcount = GetWfCamResolutionCount();

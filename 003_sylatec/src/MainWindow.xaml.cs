@@ -4242,6 +4242,15 @@ namespace sylatec
                 global.pCameraNamesList.Clear();
 
                 int count = CameraHelp.GetDeviceCount();
+                if (count > 0 && global.isWifiCamera)
+                {
+                    if (global.isOpenCameraA)
+                    {
+                        global.isOpenCameraA = false;
+                        CameraHelp.CloseWfCamera();
+                    }
+                    global.isWifiCamera = false;
+                }
                 // USB cameras are tried first. If there are none, a Wi-Fi camera with at least one
                 // resolution is used. If that also fails, the failure dialog is shown and the
                 // timer stays stopped until a plug event or CloseImgBt_Click starts it again.
