@@ -103,7 +103,16 @@ namespace sylatec
         {
 
             Spire.Presentation.Presentation ppt = new Spire.Presentation.Presentation();
-            ppt.LoadFromFile(pptPath);
+            try
+            {
+                ppt.LoadFromFile(pptPath);
+            }
+            catch (Exception)
+            {
+                ppt.Dispose();
+                this.Dispatcher.BeginInvoke(new ProgressUpdateDelegate(SetProgressValuePro), -100, 0, 0, "");
+                return;
+            }
 
             ppCount = 0;
             // Progress messages share one delegate. -99 sets the bar's range to the slide count
@@ -127,9 +136,10 @@ namespace sylatec
                 this.Dispatcher.BeginInvoke(new ProgressUpdateDelegate(SetProgressValuePro), ppCount, 0, 0,filename);
             }
 
+            int slideCount = ppt.Slides.Count;
             ppt.Dispose();
 
-            if ( ppCount == ppt.Slides.Count )
+            if ( ppCount == slideCount )
             {
                 this.Dispatcher.BeginInvoke(new ProgressUpdateDelegate(SetProgressValuePro), -100, 0, 0, "");
             }
