@@ -562,7 +562,7 @@ namespace sylatec
             String defalutName1 = Environment.GetFolderPath(Environment.SpecialFolder.Personal) + @"\paint.png";
             // A camera save gets a new name in ImagesFolder, built from the time to the second. In
             // image mode the target becomes the opened image's own path.
-            String name = DateTime.Now.ToString("yyyyMMddhhmmss");
+            String name = DateTime.Now.ToString("yyyyMMddHHmmss");
             global.ImgSavePath = global.ImagesFolder + @"\" + name + ".jpg";
             if (global.isImageMode == true)
             {

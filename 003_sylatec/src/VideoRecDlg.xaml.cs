@@ -237,7 +237,7 @@ namespace sylatec
                 count = 0;//开始录制视频
 
                 //视频保存路径
-                string timeStr = System.DateTime.Now.ToString("yyyyMMddhhmmssfff");
+                string timeStr = System.DateTime.Now.ToString("yyyyMMddHHmmssfff");
                 videoSavePath = global.ImagesFolder + "\\" + timeStr + ".avi";
                 if (global.pRecordFormat == 1)      //录制格式wmv
                 {
