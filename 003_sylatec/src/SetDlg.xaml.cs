@@ -91,6 +91,7 @@ namespace sylatec
         public SetDlg()
         {
             this.InitializeComponent();
+            OcrFormatCbBox.SelectionChanged += (s, args) => OcrFormatCbBox_RequestBringIntoView(s, null);
             
         }
         /// <summary>
@@ -162,7 +163,7 @@ namespace sylatec
             }
             if (global.isSaveConfig)
             {
-                SetCameraCotrolParms(VideoExposure,curVal, global.pVideoParamObj.isAutoExp);
+                SetCameraCotrolParms(VideoExposure,global.pVideoParamObj.Exposure, global.pVideoParamObj.isAutoExp);
             }
             // The remaining parameters have no slider. They are only range-checked and re-applied
             // to the device.
@@ -737,7 +738,7 @@ namespace sylatec
             // Remembered before the list is rebuilt, so the same resolution can be reselected
             // afterwards.
             string sRes = "";
-            if (PreResCbBox.Items.Count > 0)
+            if (PreResCbBox.Items.Count > 0 && PreResCbBox.SelectedItem != null)
             {
                 sRes = PreResCbBox.SelectedItem.ToString();
             }
@@ -821,8 +822,8 @@ namespace sylatec
             {
                 return;
             }
-            // The format is stored when the combo box requests to be brought into view, not on a
-            // selection change.
+            // The format is stored on a selection change and when the combo box requests to be
+            // brought into view.
             global.OcrOutFormat = OcrFormatCbBox.SelectedIndex;
         }
 
