@@ -173,6 +173,32 @@ public class StartTests
         Assert.Equal("None", (string)XDocument.Parse(Read("AssistCamDlg.xaml")).Root.Attribute("WindowStyle"));
     }
 
+    static MethodDefinition Method(string type, string name) => Exe.GetType("sylatec." + type).Methods.Single(m => m.Name == name);
+
+    [Fact]
+    public void Save_KeepsTheOpenedPictureAndEarlierShots()
+    {
+        // In image mode the ink is merged onto cam.jpg and written over the opened file, so the
+        // opened file must be copied there first, not an old camera frame left in it.
+        Assert.Contains(Method("BottomToolDlg", "BtSave_Click").Body.Instructions,
+            i => (i.Operand as MethodReference)?.FullName == "System.Void System.IO.File::Copy(System.String,System.String,System.Boolean)");
+        // Names are taken from the time to the second: on a 12-hour clock 9 am and 9 pm are alike.
+        var formats = Exe.Types.SelectMany(t => t.Methods).Where(m => m.HasBody).SelectMany(m => m.Body.Instructions)
+            .Where(i => i.OpCode == OpCodes.Ldstr).Select(i => (string)i.Operand).Where(s => s.StartsWith("yyyyMMdd")).ToList();
+        Assert.Contains("yyyyMMddHHmmss", formats);
+        Assert.DoesNotContain(formats, f => f.Contains("hh"));
+    }
+
+    [Fact]
+    public void Slides_AFileThatWillNotLoadEndsTheProgressInsteadOfTheProgram()
+    {
+        // ProgressRunPro runs on its own thread, where an uncaught exception ends the process.
+        var body = Method("PPTShowDlg", "ProgressRunPro").Body;
+        var load = body.Instructions.Single(i => (i.Operand as MethodReference)?.Name == "LoadFromFile");
+        Assert.Contains(body.ExceptionHandlers, h => h.HandlerType == ExceptionHandlerType.Catch
+            && h.TryStart.Offset <= load.Offset && load.Offset < h.TryEnd.Offset);
+    }
+
     [Fact]
     public void Compare_ImagesCmpAndTheLibrariesLandBesideSylatec()
     {
