@@ -1,10 +1,10 @@
 /*
  * Stand-in for KHCAPDLL.dll, the USB document camera driver that ImgContrast (001) calls
  * through the Declare lines in ImageVSImage.vb. Written from those callers
- * (ImageVSImage.2/.3/.6/.7.vb), not from the vendor's code. It holds only the called
- * functions and offers two test cameras that send a moving colour test picture as packed
- * 24-bit BGR frames. build.sh compiles it to libKHCAPDLL.so beside the exe, where Mono finds
- * it for "KHCAPDLL.dll".
+ * (ImageVSImage.Start/.Toolbars/.Camera/.CameraViewAndList.vb), not from the vendor's code.
+ * It holds only the called functions and offers two test cameras that send a moving colour
+ * test picture as packed 24-bit BGR frames. build.sh compiles it to libKHCAPDLL.so beside the
+ * exe, where Mono finds it for "KHCAPDLL.dll".
  */
 #include <pthread.h>
 #include <stdio.h>

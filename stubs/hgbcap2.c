@@ -1,6 +1,6 @@
 /*
  * Stand-in for hgbcap2.dll, the camera library ImgContrast (001) asks for camera names
- * (CAMAPI_CameraName, ImageVSImage.6.vb Check_DevName_Pix). Written from that caller, not from
+ * (CAMAPI_CameraName, ImageVSImage.Camera.vb Check_DevName_Pix). Written from that caller, not from
  * the vendor's code. It names the two test cameras of the KHCAPDLL stand-in (stubs/KHCAPDLL.c).
  * build.sh compiles it to libhgbcap2.so beside the exe, where Mono finds it for "hgbcap2.dll".
  */
