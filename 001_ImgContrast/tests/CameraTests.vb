@@ -1,7 +1,7 @@
 Imports ImgContrast
 
 ''' <summary>
-''' Issue 3: the live camera through the form's own buttons, on the KHCAPDLL and hgbcap2 stand-ins
+''' The live camera through the form's own buttons, on the KHCAPDLL and hgbcap2 stand-ins
 ''' (stubs/): two test cameras whose moving picture has a red block at its top left.
 ''' </summary>
 Public Class CameraTests

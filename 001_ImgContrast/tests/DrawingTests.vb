@@ -1,7 +1,7 @@
 Imports ImgContrast
 
 ''' <summary>
-''' Issue 4: the right tool column drawing on the live camera view, its popups, saving with
+''' The right tool column drawing on the live camera view, its popups, saving with
 ''' SaveTips, the thumbnail list and the window buttons, through the form's own handlers. The form
 ''' is the default instance, as SaveTips reads it.
 ''' </summary>

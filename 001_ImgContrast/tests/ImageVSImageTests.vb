@@ -1,7 +1,7 @@
 Imports ImgContrast
 
 ''' <summary>
-''' Issue 2: start, pane layout, the image pane's jobs, linkage, drawing and language, through the
+''' Start, pane layout, the image pane's jobs, linkage, drawing and language, through the
 ''' form's own handlers.
 ''' </summary>
 Public Class ImageVSImageTests
