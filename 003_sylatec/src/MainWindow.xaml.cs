@@ -4409,11 +4409,8 @@ namespace sylatec
                                     }
                                 }
 
-                                // Despite the names, setVideoHeight holds the width and
-                                // setVideoWeight the height. They are passed in width, height
-                                // order.
-                                int setVideoHeight = global.pCamera.width;
-                                int setVideoWeight = global.pCamera.height;
+                                int setVideoWidth = global.pCamera.width;
+                                int setVideoHeight = global.pCamera.height;
 
 
                                 //设置相机数据回调函数
@@ -4469,11 +4466,11 @@ namespace sylatec
                                         }
                                     }
                                     
-                                    res = CameraHelp.OpenDevice(global.pCamera.id, setVideoHeight, setVideoWeight, temphandle, false);
+                                    res = CameraHelp.OpenDevice(global.pCamera.id, setVideoWidth, setVideoHeight, temphandle, false);
                                 }
                                 else
                                 {
-                                    res = CameraHelp.SetWfCamResolution(setVideoHeight, setVideoWeight);//wifi
+                                    res = CameraHelp.SetWfCamResolution(setVideoWidth, setVideoHeight);//wifi
                                     if(res== 0)
                                     {
                                         res = CameraHelp.OpenWfCamera();
