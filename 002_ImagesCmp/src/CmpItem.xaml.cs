@@ -216,7 +216,7 @@ namespace ImagesCmp
                 pScalePW = tmpWidth;
             }
 
-            FactScale = (double)pw / (double)pScalePW;
+            FactScale = pw / pScalePW;
 
             imgWHScale = ph / pw;
             panelWHScale = tmpWidth / tmpHeight;

@@ -704,8 +704,8 @@ namespace sylatec
                 global.pImgShowScale = sw / preWidth;
             }
             
-            global.pImgShowStartX = ((double)sw - global.pImgShowWidth) / 2;
-            global.pImgShowStartY = ((double)sh - global.pImgShowHeight) / 2;
+            global.pImgShowStartX = (sw - global.pImgShowWidth) / 2;
+            global.pImgShowStartY = (sh - global.pImgShowHeight) / 2;
 
             image1.SetValue(Canvas.LeftProperty, global.pImgShowStartX);//2018-6-15
             image1.SetValue(Canvas.TopProperty, global.pImgShowStartY);
@@ -736,7 +736,7 @@ namespace sylatec
             double b = tempW / tempH;
             if (a < b)
             {
-                cuiScreenW = (double)tempH * pw / ph;
+                cuiScreenW = tempH * pw / ph;
             }
             else
             {
@@ -753,7 +753,7 @@ namespace sylatec
             }
             else
             {
-                cuiScreenH = (double)tempW * ph / pw;
+                cuiScreenH = tempW * ph / pw;
             }
 
             // For that frame, FitScale90 is 1040 / 1848.9 = 0.5625. Turned, the picture is 1040

@@ -307,7 +307,7 @@ namespace sylatec
 
             // Only the sign of the delta matters. Scrolling down (negative) moves to the next
             // slide and scrolling up moves to the previous one.
-            double t = (double)((double)e.Delta / 5000);
+            double t = (double)e.Delta / 5000;
 
             if (t < 0)
             {
