@@ -551,10 +551,19 @@ Partial Public Class ImageVSImage
                     fileType = fileType.ToLower
                     If (fileType = "jpg" Or fileType = "bmp" Or fileType = "png" Or fileType = "tif" Or fileType = "tiff" Or fileType = "gif") Then
 
-                        Dim fs As System.IO.FileStream = New IO.FileStream(filedialog.SelectedPath & "\" & fil(cou).Name, IO.FileMode.Open, IO.FileAccess.Read)
-                        Dim thumbBmp As Bitmap = GenThumbnail(CType(Image.FromStream(fs, False), Bitmap))
-                        fs.Flush()
-                        fs.Close()
+                        Dim thumbBmp As Bitmap
+                        Using fs As System.IO.FileStream = New IO.FileStream(filedialog.SelectedPath & "\" & fil(cou).Name, IO.FileMode.Open, IO.FileAccess.Read)
+                            Try
+                                Using srcBmp As Bitmap = CType(Image.FromStream(fs, False), Bitmap)
+                                    thumbBmp = GenThumbnail(srcBmp)
+                                End Using
+                            Catch ex As ArgumentException
+                                ' A file that does not decode as a picture is left out of the list.
+                                Continue For
+                            End Try
+                            fs.Flush()
+                            fs.Close()
+                        End Using
                         ImageList1.Images.Add(thumbBmp)
                         ' IType counts only the added images, so each item's image index matches
                         ' its thumbnail in ImageList1.

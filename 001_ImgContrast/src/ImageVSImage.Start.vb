@@ -8,10 +8,12 @@ Partial Public Class ImageVSImage
     ''' </summary>
     Public Sub callback_do(ByVal ptr As IntPtr, ByVal ww As Integer, ByVal hh As Integer)
         If goflag = True Then
-            If 翻转角度 = 0 Then rora0(ptr, ww, hh, bufo) '这里是旋转的代码
-            If 翻转角度 = 90 Then rora90(ptr, ww, hh, bufo)
-            If 翻转角度 = 180 Then rora180(ptr, ww, hh, bufo)
-            If 翻转角度 = 270 Then rora270(ptr, ww, hh, bufo)
+            SyncLock bufoLock
+                If 翻转角度 = 0 Then rora0(ptr, ww, hh, bufo) '这里是旋转的代码
+                If 翻转角度 = 90 Then rora90(ptr, ww, hh, bufo)
+                If 翻转角度 = 180 Then rora180(ptr, ww, hh, bufo)
+                If 翻转角度 = 270 Then rora270(ptr, ww, hh, bufo)
+            End SyncLock
             ' BeginInvoke returns at once and runs 主头数据处理 later on the form's UI thread, so this
             ' callback does not wait for the frame to be handled.
             Me.BeginInvoke(New System.EventHandler(AddressOf 主头数据处理))
@@ -31,7 +33,9 @@ Partial Public Class ImageVSImage
             ' The frame is copied into a managed array first and then into bufo.
             Runtime.InteropServices.Marshal.Copy(ptr, bb, 0, len333)
 
-            Runtime.InteropServices.Marshal.Copy(bb, 0, bufo, len333)
+            SyncLock bufoLock
+                Runtime.InteropServices.Marshal.Copy(bb, 0, bufo, len333)
+            End SyncLock
             Me.BeginInvoke(New System.EventHandler(AddressOf 主头数据处理))
 
 
@@ -42,7 +46,9 @@ Partial Public Class ImageVSImage
 
 
     Public Sub 主头数据处理(ByVal sender As Object, ByVal e As System.EventArgs)
-        主头处理(bufo, 0, 0)
+        SyncLock bufoLock
+            主头处理(bufo, 0, 0)
+        End SyncLock
     End Sub
 
     Public Sub HidePanel()
@@ -243,16 +249,25 @@ Partial Public Class ImageVSImage
                 extension = Microsoft.VisualBasic.Strings.Right(files(i).Name, 3)
                 extension = extension.ToLower()
                 If extension = "jpg" Or extension = "bmp" Or extension = "png" Or extension = "tif" Or extension = "gif" Then
-                    Dim stream2 As New System.IO.FileStream(SavePath & "\" & files(i).Name, System.IO.FileMode.Open, System.IO.FileAccess.Read)
-                    ' The thumbnail is a separate 100x75 bitmap, so the stream can be closed once
-                    ' it is built.
-                    Dim map2 As System.Drawing.Bitmap = GenThumbnail(System.Drawing.Bitmap.FromStream(stream2, False))
-                    ImageList1.Images.Add(map2)
-                    ' intIndex moves only together with an ImageList add, so each item's image
-                    ' index matches its thumbnail.
-                    ListView1.Items.Add(files(i).Name, intIndex)
-                    stream2.Flush()
-                    stream2.Close()
+                    Using stream2 As New System.IO.FileStream(SavePath & "\" & files(i).Name, System.IO.FileMode.Open, System.IO.FileAccess.Read)
+                        ' The thumbnail is a separate 100x75 bitmap, so the stream can be closed once
+                        ' it is built.
+                        Dim map2 As System.Drawing.Bitmap
+                        Try
+                            Using srcBmp As System.Drawing.Bitmap = CType(System.Drawing.Bitmap.FromStream(stream2, False), System.Drawing.Bitmap)
+                                map2 = GenThumbnail(srcBmp)
+                            End Using
+                        Catch ex As ArgumentException
+                            ' A file that does not decode as a picture is left out of the list.
+                            Continue For
+                        End Try
+                        ImageList1.Images.Add(map2)
+                        ' intIndex moves only together with an ImageList add, so each item's image
+                        ' index matches its thumbnail.
+                        ListView1.Items.Add(files(i).Name, intIndex)
+                        stream2.Flush()
+                        stream2.Close()
+                    End Using
                     intIndex = intIndex + 1
                 End If
             Next

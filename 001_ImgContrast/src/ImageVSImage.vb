@@ -57,6 +57,8 @@ Partial Public Class ImageVSImage
     ''' value as their destination.
     ''' </summary>
     Private bufo As IntPtr = IntPtr.Zero
+    ' The camera thread writes bufo and the UI thread draws from it, one at a time.
+    Private ReadOnly bufoLock As New Object()
 
 #Disable Warning BC42105 ' Function doesn't return a value on all code paths
     Public Declare Function previewDeviceA Lib "KHCAPDLL.dll" (ByVal id As Integer, ByVal isJpg As Integer, ByVal ww As Integer, _
