@@ -30,31 +30,43 @@ Partial Public Class ImageVSImage
         Me.LineWidth1.LinWidth = 1
         Me.LineWidth1.NormalRefresh()
         Me.LineWidth1.ClickEvent = AddressOf LineWidthClick
+        RemoveHandler LineWidth1.MouseEnter, AddressOf Panel14_MouseEnter
+        RemoveHandler LineWidth1.MouseLeave, AddressOf Panel14_MouseLeave
         AddHandler LineWidth1.MouseEnter, AddressOf Panel14_MouseEnter  '非透明界面
         AddHandler LineWidth1.MouseLeave, AddressOf Panel14_MouseLeave  '非透明界面
         Me.LineWidth2.LinWidth = 3
         Me.LineWidth2.NormalRefresh()
         Me.LineWidth2.ClickEvent = AddressOf LineWidthClick
+        RemoveHandler LineWidth2.MouseEnter, AddressOf Panel14_MouseEnter
+        RemoveHandler LineWidth2.MouseLeave, AddressOf Panel14_MouseLeave
         AddHandler LineWidth2.MouseEnter, AddressOf Panel14_MouseEnter  '非透明界面
         AddHandler LineWidth2.MouseLeave, AddressOf Panel14_MouseLeave  '非透明界面
         Me.LineWidth3.LinWidth = 5
         Me.LineWidth3.NormalRefresh()
         Me.LineWidth3.ClickEvent = AddressOf LineWidthClick
+        RemoveHandler LineWidth3.MouseEnter, AddressOf Panel14_MouseEnter
+        RemoveHandler LineWidth3.MouseLeave, AddressOf Panel14_MouseLeave
         AddHandler LineWidth3.MouseEnter, AddressOf Panel14_MouseEnter  '非透明界面
         AddHandler LineWidth3.MouseLeave, AddressOf Panel14_MouseLeave  '非透明界面
         Me.LineWidth4.LinWidth = 10
         Me.LineWidth4.NormalRefresh()
         Me.LineWidth4.ClickEvent = AddressOf LineWidthClick
+        RemoveHandler LineWidth4.MouseEnter, AddressOf Panel14_MouseEnter
+        RemoveHandler LineWidth4.MouseLeave, AddressOf Panel14_MouseLeave
         AddHandler LineWidth4.MouseEnter, AddressOf Panel14_MouseEnter  '非透明界面
         AddHandler LineWidth4.MouseLeave, AddressOf Panel14_MouseLeave  '非透明界面
         Me.LineWidth5.LinWidth = 20
         Me.LineWidth5.NormalRefresh()
         Me.LineWidth5.ClickEvent = AddressOf LineWidthClick
+        RemoveHandler LineWidth5.MouseEnter, AddressOf Panel14_MouseEnter
+        RemoveHandler LineWidth5.MouseLeave, AddressOf Panel14_MouseLeave
         AddHandler LineWidth5.MouseEnter, AddressOf Panel14_MouseEnter  '非透明界面
         AddHandler LineWidth5.MouseLeave, AddressOf Panel14_MouseLeave  '非透明界面
         Me.LineWidth6.LinWidth = 30
         Me.LineWidth6.NormalRefresh()
         Me.LineWidth6.ClickEvent = AddressOf LineWidthClick
+        RemoveHandler LineWidth6.MouseEnter, AddressOf Panel14_MouseEnter
+        RemoveHandler LineWidth6.MouseLeave, AddressOf Panel14_MouseLeave
         AddHandler LineWidth6.MouseEnter, AddressOf Panel14_MouseEnter  '非透明界面
         AddHandler LineWidth6.MouseLeave, AddressOf Panel14_MouseLeave  '非透明界面
     End Sub
@@ -143,24 +155,32 @@ Partial Public Class ImageVSImage
         Me.LineType1.mStr = "直线"
         Me.LineType1.NormalRefresh()
         Me.LineType1.ClickEvent = AddressOf LineTypeClick
+        RemoveHandler LineType1.MouseEnter, AddressOf Panel14_MouseEnter
+        RemoveHandler LineType1.MouseLeave, AddressOf Panel14_MouseLeave
         AddHandler LineType1.MouseEnter, AddressOf Panel14_MouseEnter  '非透明界面
         AddHandler LineType1.MouseLeave, AddressOf Panel14_MouseLeave  '非透明界面
         Me.LineType2.LinType = 2
         Me.LineType2.mStr = "虚线"
         Me.LineType2.NormalRefresh()
         Me.LineType2.ClickEvent = AddressOf LineTypeClick
+        RemoveHandler LineType2.MouseEnter, AddressOf Panel14_MouseEnter
+        RemoveHandler LineType2.MouseLeave, AddressOf Panel14_MouseLeave
         AddHandler LineType2.MouseEnter, AddressOf Panel14_MouseEnter  '非透明界面
         AddHandler LineType2.MouseLeave, AddressOf Panel14_MouseLeave  '非透明界面
         Me.LineType3.LinType = 3
         Me.LineType3.mStr = "箭头"
         Me.LineType3.NormalRefresh()
         Me.LineType3.ClickEvent = AddressOf LineTypeClick
+        RemoveHandler LineType3.MouseEnter, AddressOf Panel14_MouseEnter
+        RemoveHandler LineType3.MouseLeave, AddressOf Panel14_MouseLeave
         AddHandler LineType3.MouseEnter, AddressOf Panel14_MouseEnter  '非透明界面
         AddHandler LineType3.MouseLeave, AddressOf Panel14_MouseLeave  '非透明界面
         Me.LineType4.LinType = 4
         Me.LineType4.mStr = "任意线"
         Me.LineType4.NormalRefresh()
         Me.LineType4.ClickEvent = AddressOf LineTypeClick
+        RemoveHandler LineType4.MouseEnter, AddressOf Panel14_MouseEnter
+        RemoveHandler LineType4.MouseLeave, AddressOf Panel14_MouseLeave
         AddHandler LineType4.MouseEnter, AddressOf Panel14_MouseEnter  '非透明界面
         AddHandler LineType4.MouseLeave, AddressOf Panel14_MouseLeave  '非透明界面
     End Sub
@@ -330,41 +350,57 @@ Partial Public Class ImageVSImage
         Me.MColor1.myColor = "白色"
         Me.MColor1.NormalRefresh()
         Me.MColor1.ClickEvent = AddressOf ColorClick
+        RemoveHandler MColor1.MouseEnter, AddressOf Panel14_MouseEnter
+        RemoveHandler MColor1.MouseLeave, AddressOf Panel14_MouseLeave
         AddHandler MColor1.MouseEnter, AddressOf Panel14_MouseEnter  '非透明界面
         AddHandler MColor1.MouseLeave, AddressOf Panel14_MouseLeave  '非透明界面
         Me.MColor2.myColor = "黄色"
         Me.MColor2.NormalRefresh()
         Me.MColor2.ClickEvent = AddressOf ColorClick
+        RemoveHandler MColor2.MouseEnter, AddressOf Panel14_MouseEnter
+        RemoveHandler MColor2.MouseLeave, AddressOf Panel14_MouseLeave
         AddHandler MColor2.MouseEnter, AddressOf Panel14_MouseEnter  '非透明界面
         AddHandler MColor2.MouseLeave, AddressOf Panel14_MouseLeave  '非透明界面
         Me.MColor3.myColor = "洋红"
         Me.MColor3.NormalRefresh()
         Me.MColor3.ClickEvent = AddressOf ColorClick
+        RemoveHandler MColor3.MouseEnter, AddressOf Panel14_MouseEnter
+        RemoveHandler MColor3.MouseLeave, AddressOf Panel14_MouseLeave
         AddHandler MColor3.MouseEnter, AddressOf Panel14_MouseEnter  '非透明界面
         AddHandler MColor3.MouseLeave, AddressOf Panel14_MouseLeave  '非透明界面
         Me.MColor4.myColor = "青色"
         Me.MColor4.NormalRefresh()
         Me.MColor4.ClickEvent = AddressOf ColorClick
+        RemoveHandler MColor4.MouseEnter, AddressOf Panel14_MouseEnter
+        RemoveHandler MColor4.MouseLeave, AddressOf Panel14_MouseLeave
         AddHandler MColor4.MouseEnter, AddressOf Panel14_MouseEnter  '非透明界面
         AddHandler MColor4.MouseLeave, AddressOf Panel14_MouseLeave  '非透明界面
         Me.MColor5.myColor = "蓝色"
         Me.MColor5.NormalRefresh()
         Me.MColor5.ClickEvent = AddressOf ColorClick
+        RemoveHandler MColor5.MouseEnter, AddressOf Panel14_MouseEnter
+        RemoveHandler MColor5.MouseLeave, AddressOf Panel14_MouseLeave
         AddHandler MColor5.MouseEnter, AddressOf Panel14_MouseEnter  '非透明界面
         AddHandler MColor5.MouseLeave, AddressOf Panel14_MouseLeave  '非透明界面
         Me.MColor6.myColor = "绿色"
         Me.MColor6.NormalRefresh()
         Me.MColor6.ClickEvent = AddressOf ColorClick
+        RemoveHandler MColor6.MouseEnter, AddressOf Panel14_MouseEnter
+        RemoveHandler MColor6.MouseLeave, AddressOf Panel14_MouseLeave
         AddHandler MColor6.MouseEnter, AddressOf Panel14_MouseEnter  '非透明界面
         AddHandler MColor6.MouseLeave, AddressOf Panel14_MouseLeave  '非透明界面
         Me.MColor7.myColor = "红色"
         Me.MColor7.NormalRefresh()
         Me.MColor7.ClickEvent = AddressOf ColorClick
+        RemoveHandler MColor7.MouseEnter, AddressOf Panel14_MouseEnter
+        RemoveHandler MColor7.MouseLeave, AddressOf Panel14_MouseLeave
         AddHandler MColor7.MouseEnter, AddressOf Panel14_MouseEnter  '非透明界面
         AddHandler MColor7.MouseLeave, AddressOf Panel14_MouseLeave  '非透明界面
         Me.MColor8.myColor = "黑色"
         Me.MColor8.NormalRefresh()
         Me.MColor8.ClickEvent = AddressOf ColorClick
+        RemoveHandler MColor8.MouseEnter, AddressOf Panel14_MouseEnter
+        RemoveHandler MColor8.MouseLeave, AddressOf Panel14_MouseLeave
         AddHandler MColor8.MouseEnter, AddressOf Panel14_MouseEnter  '非透明界面
         AddHandler MColor8.MouseLeave, AddressOf Panel14_MouseLeave  '非透明界面
     End Sub
@@ -408,6 +444,8 @@ Partial Public Class ImageVSImage
         Me.VTrackBar1.Refresh()
         Me.VTrackBar1.minValue = 0
         Me.VTrackBar1.maxValue = 100
+        RemoveHandler VTrackBar1.MouseEnter, AddressOf Panel14_MouseEnter
+        RemoveHandler VTrackBar1.MouseLeave, AddressOf Panel14_MouseLeave
         AddHandler VTrackBar1.MouseEnter, AddressOf Panel14_MouseEnter  '非透明界面
         AddHandler VTrackBar1.MouseLeave, AddressOf Panel14_MouseLeave  '非透明界面
 
