@@ -31,6 +31,10 @@ Public Module LanguageHelper
                 ' Nothing is returned when the key is missing, so the current text stays.
                 If txt IsNot Nothing Then ctrl.Text = txt
             End If
+            If TypeOf ctrl Is Form Then
+                Dim formTxt As String = rm.GetString("$this.Text")
+                If formTxt IsNot Nothing Then ctrl.Text = formTxt
+            End If
 
             ' 2. 递归子控件（普通容器）
             For Each child As Control In ctrl.Controls
