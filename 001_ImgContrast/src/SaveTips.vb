@@ -39,8 +39,8 @@ Public Class SaveTips
 
     Private Sub SaveTips_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' "/" yields a Double, rounded on assignment, so (601 - 150) / 2 = 225.5 becomes 226.
-        Me.Top = (ImageVSImage.Height - Me.Height) / 2
-        Me.Left = (ImageVSImage.Width - Me.Width) / 2
+        Me.Top = ImageVSImage.Top + (ImageVSImage.Height - Me.Height) / 2
+        Me.Left = ImageVSImage.Left + (ImageVSImage.Width - Me.Width) / 2
 
         ' Language values 0 and 1 both select Chinese; any other value selects English.
         If ImageVSImage.language = 0 Or ImageVSImage.language = 1 Then
