@@ -147,12 +147,16 @@ Public Class DrawingTests
         Dim oldPath = Environment.GetEnvironmentVariable("PATH")
         Environment.SetEnvironmentVariable("PATH", bin & ":" & oldPath)
         Try
+            form.Location = New Point(200, 100)
             Click("PictureBox保存")
             Dim saved = Directory.GetFiles(pics, "Pic_*.jpg").Single()
             Using b As New Bitmap(saved)
                 Assert.Equal(form.Size, b.Size)
             End Using
             Dim tips = Application.OpenForms.OfType(Of SaveTips)().Single()
+            ' the tips open centred over the window, wherever it stands
+            Assert.InRange(tips.Left + tips.Width / 2 - (form.Left + form.Width / 2), -1, 1)
+            Assert.InRange(tips.Top + tips.Height / 2 - (form.Top + form.Height / 2), -1, 1)
             Fire(F("Label2", tips), "OnClick", EventArgs.Empty)
             Assert.True(tips.IsDisposed)
             Click("PictureBox保存")

@@ -68,6 +68,8 @@ Public Class ImageVSImageTests
     <Fact>
     Public Sub StartCreatesMainFormAndLoadReadsIni()
         WriteIni(0)
+        ' a file named as a picture that is none is left out, and the rest still loads
+        File.WriteAllText(Path.Combine(pics, "bad.jpg"), "not a picture")
         Dim app = GetType(ImageVSImage).Assembly.GetType("ImgContrast.My.MyApplication")
         Dim a = Activator.CreateInstance(app, True)
         Call_(a, "OnCreateMainForm")
@@ -149,11 +151,12 @@ Public Class ImageVSImageTests
         Dim isChinese = Function(s As String) s.Any(Function(ch) ch >= ChrW(&H4E00) And ch <= ChrW(&H9FFF))
         Start(2)
         Dim en = CType(F("ToolStripButton49"), ToolStripItem).Text
+        Dim enTitle = form.Text
         form.Dispose()
         Start(0)
         Dim zh = CType(F("ToolStripButton49"), ToolStripItem).Text
-        Assert.False(isChinese(en))
-        Assert.True(isChinese(zh))
+        Assert.False(isChinese(en) Or isChinese(enTitle))
+        Assert.True(isChinese(zh) And isChinese(form.Text))
     End Sub
 
 End Class
