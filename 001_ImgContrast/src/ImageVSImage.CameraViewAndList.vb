@@ -553,14 +553,8 @@ Partial Public Class ImageVSImage
 
                         Dim thumbBmp As Bitmap
                         Using fs As System.IO.FileStream = New IO.FileStream(filedialog.SelectedPath & "\" & fil(cou).Name, IO.FileMode.Open, IO.FileAccess.Read)
-                            Try
-                                Using srcBmp As Bitmap = CType(Image.FromStream(fs, False), Bitmap)
-                                    thumbBmp = GenThumbnail(srcBmp)
-                                End Using
-                            Catch ex As ArgumentException
-                                ' A file that does not decode as a picture is left out of the list.
-                                Continue For
-                            End Try
+                            thumbBmp = StreamThumbnail(fs)
+                            If thumbBmp Is Nothing Then Continue For
                             fs.Flush()
                             fs.Close()
                         End Using

@@ -63,6 +63,20 @@ Partial Public Class ImageVSImage
     End Sub
 
     ''' <summary>
+    ''' The thumbnail of the picture in the stream, or Nothing when the file does not decode as a
+    ''' picture, so the lists leave it out. The full-size picture is freed once the thumbnail is drawn.
+    ''' </summary>
+    Private Function StreamThumbnail(ByVal stream As System.IO.Stream) As System.Drawing.Bitmap
+        Try
+            Using srcBmp As System.Drawing.Bitmap = CType(System.Drawing.Bitmap.FromStream(stream, False), System.Drawing.Bitmap)
+                Return GenThumbnail(srcBmp)
+            End Using
+        Catch ex As ArgumentException
+            Return Nothing
+        End Try
+    End Function
+
+    ''' <summary>
     ''' 获取缩略图
     ''' </summary>
     ''' <param name="bmp">图片</param>
@@ -252,15 +266,8 @@ Partial Public Class ImageVSImage
                     Using stream2 As New System.IO.FileStream(SavePath & "\" & files(i).Name, System.IO.FileMode.Open, System.IO.FileAccess.Read)
                         ' The thumbnail is a separate 100x75 bitmap, so the stream can be closed once
                         ' it is built.
-                        Dim map2 As System.Drawing.Bitmap
-                        Try
-                            Using srcBmp As System.Drawing.Bitmap = CType(System.Drawing.Bitmap.FromStream(stream2, False), System.Drawing.Bitmap)
-                                map2 = GenThumbnail(srcBmp)
-                            End Using
-                        Catch ex As ArgumentException
-                            ' A file that does not decode as a picture is left out of the list.
-                            Continue For
-                        End Try
+                        Dim map2 As System.Drawing.Bitmap = StreamThumbnail(stream2)
+                        If map2 Is Nothing Then Continue For
                         ImageList1.Images.Add(map2)
                         ' intIndex moves only together with an ImageList add, so each item's image
                         ' index matches its thumbnail.
