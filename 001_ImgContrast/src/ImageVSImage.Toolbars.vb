@@ -659,13 +659,13 @@ Partial Public Class ImageVSImage
             PanelCam.Left = ImgForm(formId).Left + 2
             PanelCam.Width = ImgForm(formId).Width - 4
             PanelCam.Height = ImgForm(formId).Height - 4
-            ' The camera is opened only when the panel is hidden, and only then is VideoFormID set
-            ' to the selected pane.
+            ' The camera is opened only when the panel is hidden. VideoFormID follows the panel to
+            ' the selected pane either way.
             If PanelCam.Visible = False Then
                 委托打开()
                 PanelCam.Visible = True
-                VideoFormID = formId
             End If
+            VideoFormID = formId
 
             seeBmp = New Bitmap(PanelCam.Width, PanelCam.Height, System.Drawing.Imaging.PixelFormat.Format32bppPArgb)
             '底层

@@ -61,6 +61,12 @@ Public Class CameraTests
         ' fitted into the panel's picture, nothing of the empty grey left in its middle
         Dim all = CType(F("bm_All"), Bitmap)
         Assert.NotEqual(Color.FromArgb(50, 50, 50).ToArgb(), all.GetPixel(all.Width \ 2, all.Height \ 2).ToArgb())
+        ' shown again over another pane, the view stays there when the panes are laid out anew
+        Call_(Pane(1), "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))
+        Open()
+        Click("Button2")
+        p = Pane(1)
+        Assert.Equal(New Rectangle(p.Left + 2, p.Top + 2, p.Width - 4, p.Height - 4), Cam().Bounds)
     End Sub
 
     <Fact>
