@@ -536,6 +536,11 @@ Partial Public Class ImageVSImage
         ' on an 800-wide panel gives 560.
         mW = Round((ImgWidth * 放大倍数) / 100)
         mH = Round((ImgHeight * 放大倍数) / 100)
+        If RoateCount = 1 Or RoateCount = 3 Then
+            '旋转90度，则宽高相反
+            mW = ImgHeight
+            mH = ImgWidth
+        End If
 
         临时文字 = CStr(100) + "%"
         临时文字时间 = GetTickCount

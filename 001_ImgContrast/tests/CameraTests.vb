@@ -78,6 +78,8 @@ Public Class CameraTests
         Assert.False(IsRed(5, 5))
         Click("ToolStripButton5")
         Assert.Equal(100, CInt(F("放大倍数")))
+        ' actual size centres the turned picture, 720 wide and 1280 high
+        Assert.Equal({Math.Round((720 - Cam().Width) / 2), Math.Round((1280 - Cam().Height) / 2)}, {CDbl(F("图片起始X")), CDbl(F("图片起始Y"))})
         Click("ToolStripButton1")
         Assert.Equal(110, CInt(F("放大倍数")))
         Click("ToolStripButton6")
