@@ -278,6 +278,8 @@ Partial Public Class ImageVSImage
         ' Only the sign is used. For example, Delta 120 with 3 lines gives 360 / 150 = 2.4,
         ' rounded to 2. A result of 0 falls to the else branch and calls 缩小.
         Dim zoomNum As Integer = e.Delta * SystemInformation.MouseWheelScrollLines / 150
+        ' The cursor in the form's coordinates, which the panes' bounds use.
+        Dim pos As Point = PointToClient(System.Windows.Forms.Cursor.Position)
 
         If zoomNum > 0 Then
             ' In linked mode every pane and the video zoom together, and nothing else runs.
@@ -293,7 +295,7 @@ Partial Public Class ImageVSImage
                 If isOpenMainCam Then
                     ' The video zooms only when the cursor is strictly inside the bounds of the
                     ' pane at VideoFormID. The selected pane zooms in either case.
-                    If System.Windows.Forms.Cursor.Position.X > ImgForm(VideoFormID).Left And System.Windows.Forms.Cursor.Position.X < (ImgForm(VideoFormID).Left + ImgForm(VideoFormID).Width) And System.Windows.Forms.Cursor.Position.Y > ImgForm(VideoFormID).Top And System.Windows.Forms.Cursor.Position.Y < (ImgForm(VideoFormID).Top + ImgForm(VideoFormID).Height) Then
+                    If pos.X > ImgForm(VideoFormID).Left And pos.X < (ImgForm(VideoFormID).Left + ImgForm(VideoFormID).Width) And pos.Y > ImgForm(VideoFormID).Top And pos.Y < (ImgForm(VideoFormID).Top + ImgForm(VideoFormID).Height) Then
                         ZoomOut()
                     End If
                 End If
@@ -312,7 +314,7 @@ Partial Public Class ImageVSImage
                 Exit Sub
             Else
                 If isOpenMainCam Then
-                    If System.Windows.Forms.Cursor.Position.X > ImgForm(VideoFormID).Left And System.Windows.Forms.Cursor.Position.X < (ImgForm(VideoFormID).Left + ImgForm(VideoFormID).Width) And System.Windows.Forms.Cursor.Position.Y > ImgForm(VideoFormID).Top And System.Windows.Forms.Cursor.Position.Y < (ImgForm(VideoFormID).Top + ImgForm(VideoFormID).Height) Then
+                    If pos.X > ImgForm(VideoFormID).Left And pos.X < (ImgForm(VideoFormID).Left + ImgForm(VideoFormID).Width) And pos.Y > ImgForm(VideoFormID).Top And pos.Y < (ImgForm(VideoFormID).Top + ImgForm(VideoFormID).Height) Then
                         ZoomIn()
                     End If
                 End If

@@ -88,6 +88,18 @@ Public Class CameraTests
     End Sub
 
     <Fact>
+    Public Sub WheelOverCameraPaneZoomsLivePicture()
+        Open()
+        form.Location = New Point(300, 200)
+        Dim p = Pane(CInt(F("VideoFormID")))
+        Dim zoom = CInt(F("放大倍数"))
+        ' near the pane's far corner, which on the screen lies outside the pane's form-relative bounds
+        Cursor.Position = form.PointToScreen(New Point(p.Right - 10, p.Bottom - 10))
+        Call_(form, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, 120))
+        Assert.Equal(zoom + 10, CInt(F("放大倍数")))
+    End Sub
+
+    <Fact>
     Public Sub PhotoGoesToFolderPaneAndList()
         Open()
         Dim list = CType(F("ListView1"), ListView)
