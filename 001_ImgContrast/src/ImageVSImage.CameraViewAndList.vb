@@ -595,15 +595,16 @@ Partial Public Class ImageVSImage
     Private Sub 复制ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 复制ToolStripMenuItem.Click
         If ListView1.SelectedItems.Count < 1 Then Exit Sub
         Clipboard.SetDataObject(DBNull.Value)
+        Dim m_array As Array = Array.CreateInstance(Type.GetType("System.String"), ListView1.SelectedItems.Count) '声明一个数组，一维的
         For Each item As ListViewItem In ListView1.SelectedItems
-            Dim m_array As Array = Array.CreateInstance(Type.GetType("System.String"), 1) '声明一个数组，一维的
-            m_array.SetValue(SavePath & "\" & item.Text, 0) '给数组赋值
-            ' Paths are put on the clipboard in the FileNameW format as a one-element string
-            ' array. True keeps the data after the program exits.
-            Dim DataObject As New DataObject("FileNameW", m_array)
-            Clipboard.SetDataObject(DataObject, True)
-
+            m_array.SetValue(SavePath & "\" & item.Text, ListView1.SelectedItems.IndexOf(item)) '给数组赋值
         Next
+        ' All the selected paths are put on the clipboard at once as a string array, in the
+        ' FileNameW format and as FileDrop, which carries several files. True keeps the data after
+        ' the program exits.
+        Dim DataObject As New DataObject("FileNameW", m_array)
+        DataObject.SetData(DataFormats.FileDrop, m_array)
+        Clipboard.SetDataObject(DataObject, True)
     End Sub
 
     Private Sub 重命名ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 重命名ToolStripMenuItem.Click

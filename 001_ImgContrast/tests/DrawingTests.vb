@@ -176,6 +176,11 @@ Public Class DrawingTests
         List().Items(names.IndexOf("a.png")).Selected = True
         CallByName(F("复制ToolStripMenuItem"), "PerformClick", CallType.Method)
         Assert.Equal(pics & "\a.png", CType(Clipboard.GetData("FileNameW"), String())(0))
+        ' several selected files are all copied
+        List().Items(names.IndexOf("b.png")).Selected = True
+        CallByName(F("复制ToolStripMenuItem"), "PerformClick", CallType.Method)
+        Assert.Equal({pics & "\a.png", pics & "\b.png"}, CType(Clipboard.GetData(DataFormats.FileDrop), String()).OrderBy(Function(n) n))
+        List().Items(names.IndexOf("b.png")).Selected = False
         List().Items(names.IndexOf("a.png")).Selected = False
         ' the first item goes, so the later thumbnails move up
         Dim gone = names(0)
