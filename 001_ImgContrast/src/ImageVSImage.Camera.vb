@@ -266,6 +266,8 @@ Partial Public Class ImageVSImage
         If DevCount = 0 Then
             ComboBox1.Items.Clear()
             ComboBox2.Items.Clear()
+            ' The cleared lists are rebuilt when a camera comes back.
+            AllDevCount = 0
         Else
             ' The lists are rebuilt only when the camera count changes, and the timer is paused
             ' while they are rebuilt.
