@@ -191,14 +191,18 @@ Partial Public Class ImageVSImage
                 g.DrawPath(Lpen, LinePath)
             End Using
             '画临时线
-            Me.PanelCam.CreateGraphics.DrawImage(bufBmp, 0, 0)
+            Using g As Graphics = Me.PanelCam.CreateGraphics
+                g.DrawImage(bufBmp, 0, 0)
+            End Using
         End If
         If mshape = 8 And 左键按下 Then
             Using g As Graphics = Graphics.FromImage(glitterBmp)
                 g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
                 g.DrawPath(Lpen, LinePath)
             End Using
-            Me.PanelCam.CreateGraphics.DrawImage(glitterBmp, 0, 0)
+            Using g As Graphics = Me.PanelCam.CreateGraphics
+                g.DrawImage(glitterBmp, 0, 0)
+            End Using
         End If
 
     End Sub

@@ -128,7 +128,9 @@ Partial Public Class ImageVSImage
             gr_All.DrawString(临时文字, ThisFont, bs, ThisPoint)
         End If
         ' The frame is composed off screen and shown with a single draw.
-        PanelCam.CreateGraphics.DrawImage(bm_All, 0, 0, bm_All.Width, bm_All.Height)
+        Using g As Graphics = PanelCam.CreateGraphics
+            g.DrawImage(bm_All, 0, 0, bm_All.Width, bm_All.Height)
+        End Using
         goflag = True
     End Sub
     ''' <summary>
