@@ -598,8 +598,8 @@ Partial Public Class ImageVSImage
         If ListView1.SelectedItems.Count < 1 Then Exit Sub
         Clipboard.SetDataObject(DBNull.Value)
         Dim m_array As Array = Array.CreateInstance(Type.GetType("System.String"), ListView1.SelectedItems.Count) '声明一个数组，一维的
-        For Each item As ListViewItem In ListView1.SelectedItems
-            m_array.SetValue(SavePath & "\" & item.Text, ListView1.SelectedItems.IndexOf(item)) '给数组赋值
+        For i As Integer = 0 To ListView1.SelectedItems.Count - 1
+            m_array.SetValue(SavePath & "\" & ListView1.SelectedItems(i).Text, i) '给数组赋值
         Next
         ' All the selected paths are put on the clipboard at once as a string array, in the
         ' FileNameW format and as FileDrop, which carries several files. True keeps the data after
